@@ -1010,3 +1010,700 @@ Public Class Settlement
         End Set
     End Property
 End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01"),  _
+ System.Xml.Serialization.XmlRootAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IsNullable:=false)>  _
+Public Class AuditFile
+    
+    Private headerField As New Header
+    
+    Private masterFilesField() As Object
+    
+    Private generalLedgerEntriesField As AuditFileGeneralLedgerEntries
+    
+    Private sourceDocumentsField() As AuditFileSalesInvoices
+    
+    Public Property Header() As Header
+        Get
+            Return Me.headerField
+        End Get
+        Set
+            Me.headerField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlArrayItemAttribute("Customer", GetType(Customer), IsNullable:=false),  _
+     System.Xml.Serialization.XmlArrayItemAttribute("GeneralLedger", GetType(GeneralLedger), IsNullable:=false),  _
+     System.Xml.Serialization.XmlArrayItemAttribute("Product", GetType(Product), IsNullable:=false),  _
+     System.Xml.Serialization.XmlArrayItemAttribute("Supplier", GetType(Supplier), IsNullable:=false),  _
+     System.Xml.Serialization.XmlArrayItemAttribute("TaxTable", GetType(MasterFilesTaxTable), IsNullable:=false)>  _
+    Public Property MasterFiles() As Object()
+        Get
+            Return Me.masterFilesField
+        End Get
+        Set
+            Me.masterFilesField = value
+        End Set
+    End Property
+    
+    Public Property GeneralLedgerEntries() As AuditFileGeneralLedgerEntries
+        Get
+            Return Me.generalLedgerEntriesField
+        End Get
+        Set
+            Me.generalLedgerEntriesField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlArrayItemAttribute("SalesInvoices", IsNullable:=false)>  _
+    Public Property SourceDocuments() As AuditFileSalesInvoices()
+        Get
+            Return Me.sourceDocumentsField
+        End Get
+        Set
+            Me.sourceDocumentsField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01"),  _
+ System.Xml.Serialization.XmlRootAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IsNullable:=false)>  _
+Public Class Header
+    
+    Private auditFileVersionField As String
+    
+    Private companyIDField As String
+    
+    Private taxRegistrationNumberField As String
+    
+    Private taxAccountingBasisField As String
+    
+    Private companyNameField As String
+    
+    Private companyAddressField As New AddressStructure
+    
+    Private fiscalYearField As String
+    
+    Private startDateField As Date
+    
+    Private endDateField As Date
+    
+    Private currencyCodeField As String
+    
+    Private dateCreatedField As Date
+    
+    Private productIDField As String
+    
+    Private productVersionField As String
+    
+    Public Property AuditFileVersion() As String
+        Get
+            Return Me.auditFileVersionField
+        End Get
+        Set
+            Me.auditFileVersionField = value
+        End Set
+    End Property
+    
+    Public Property CompanyID() As String
+        Get
+            Return Me.companyIDField
+        End Get
+        Set
+            Me.companyIDField = value
+        End Set
+    End Property
+    
+    Public Property TaxRegistrationNumber() As String
+        Get
+            Return Me.taxRegistrationNumberField
+        End Get
+        Set
+            Me.taxRegistrationNumberField = value
+        End Set
+    End Property
+    
+    Public Property TaxAccountingBasis() As String
+        Get
+            Return Me.taxAccountingBasisField
+        End Get
+        Set
+            Me.taxAccountingBasisField = value
+        End Set
+    End Property
+    
+    Public Property CompanyName() As String
+        Get
+            Return Me.companyNameField
+        End Get
+        Set
+            Me.companyNameField = value
+        End Set
+    End Property
+    
+    Public Property CompanyAddress() As AddressStructure
+        Get
+            Return Me.companyAddressField
+        End Get
+        Set
+            Me.companyAddressField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlElementAttribute(DataType:="integer")>  _
+    Public Property FiscalYear() As String
+        Get
+            Return Me.fiscalYearField
+        End Get
+        Set
+            Me.fiscalYearField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlElementAttribute(DataType:="date")>  _
+    Public Property StartDate() As Date
+        Get
+            Return Me.startDateField
+        End Get
+        Set
+            Me.startDateField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlElementAttribute(DataType:="date")>  _
+    Public Property EndDate() As Date
+        Get
+            Return Me.endDateField
+        End Get
+        Set
+            Me.endDateField = value
+        End Set
+    End Property
+    
+    Public Property CurrencyCode() As String
+        Get
+            Return Me.currencyCodeField
+        End Get
+        Set
+            Me.currencyCodeField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlElementAttribute(DataType:="date")>  _
+    Public Property DateCreated() As Date
+        Get
+            Return Me.dateCreatedField
+        End Get
+        Set
+            Me.dateCreatedField = value
+        End Set
+    End Property
+    
+    Public Property ProductID() As String
+        Get
+            Return Me.productIDField
+        End Get
+        Set
+            Me.productIDField = value
+        End Set
+    End Property
+    
+    Public Property ProductVersion() As String
+        Get
+            Return Me.productVersionField
+        End Get
+        Set
+            Me.productVersionField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01")>  _
+Public Class AddressStructure
+    
+    Private addressDetailField As String
+    
+    Private cityField As String
+    
+    Private postalCodeField As String
+    
+    Private countryField As String
+    
+    Public Property AddressDetail() As String
+        Get
+            Return Me.addressDetailField
+        End Get
+        Set
+            Me.addressDetailField = value
+        End Set
+    End Property
+    
+    Public Property City() As String
+        Get
+            Return Me.cityField
+        End Get
+        Set
+            Me.cityField = value
+        End Set
+    End Property
+    
+    Public Property PostalCode() As String
+        Get
+            Return Me.postalCodeField
+        End Get
+        Set
+            Me.postalCodeField = value
+        End Set
+    End Property
+    
+    Public Property Country() As String
+        Get
+            Return Me.countryField
+        End Get
+        Set
+            Me.countryField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01"),  _
+ System.Xml.Serialization.XmlRootAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IsNullable:=false)>  _
+Public Class GeneralLedger
+    
+    Private accountIDField As String
+    
+    Private accountDescriptionField As String
+    
+    Private openingDebitBalanceField As Decimal
+    
+    Private openingCreditBalanceField As Decimal
+    
+    Private closingDebitBalanceField As Decimal
+    
+    Private closingCreditBalanceField As Decimal
+    
+    Public Property AccountID() As String
+        Get
+            Return Me.accountIDField
+        End Get
+        Set
+            Me.accountIDField = value
+        End Set
+    End Property
+    
+    Public Property AccountDescription() As String
+        Get
+            Return Me.accountDescriptionField
+        End Get
+        Set
+            Me.accountDescriptionField = value
+        End Set
+    End Property
+    
+    Public Property OpeningDebitBalance() As Decimal
+        Get
+            Return Me.openingDebitBalanceField
+        End Get
+        Set
+            Me.openingDebitBalanceField = value
+        End Set
+    End Property
+    
+    Public Property OpeningCreditBalance() As Decimal
+        Get
+            Return Me.openingCreditBalanceField
+        End Get
+        Set
+            Me.openingCreditBalanceField = value
+        End Set
+    End Property
+    
+    Public Property ClosingDebitBalance() As Decimal
+        Get
+            Return Me.closingDebitBalanceField
+        End Get
+        Set
+            Me.closingDebitBalanceField = value
+        End Set
+    End Property
+    
+    Public Property ClosingCreditBalance() As Decimal
+        Get
+            Return Me.closingCreditBalanceField
+        End Get
+        Set
+            Me.closingCreditBalanceField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01"),  _
+ System.Xml.Serialization.XmlRootAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IsNullable:=false)>  _
+Public Class Customer
+    
+    Private customerIDField As String
+    
+    Private customerTaxIDField As String
+    
+    Private companyNameField As String
+    
+    Private billingAddressField As New AddressStructure
+    
+    Private telephoneField As String
+    
+    Private emailField As String
+    
+    Private websiteField As String
+    
+    Public Property CustomerID() As String
+        Get
+            Return Me.customerIDField
+        End Get
+        Set
+            Me.customerIDField = value
+        End Set
+    End Property
+    
+    Public Property CustomerTaxID() As String
+        Get
+            Return Me.customerTaxIDField
+        End Get
+        Set
+            Me.customerTaxIDField = value
+        End Set
+    End Property
+    
+    Public Property CompanyName() As String
+        Get
+            Return Me.companyNameField
+        End Get
+        Set
+            Me.companyNameField = value
+        End Set
+    End Property
+    
+    Public Property BillingAddress() As AddressStructure
+        Get
+            Return Me.billingAddressField
+        End Get
+        Set
+            Me.billingAddressField = value
+        End Set
+    End Property
+    
+    Public Property Telephone() As String
+        Get
+            Return Me.telephoneField
+        End Get
+        Set
+            Me.telephoneField = value
+        End Set
+    End Property
+    
+    Public Property Email() As String
+        Get
+            Return Me.emailField
+        End Get
+        Set
+            Me.emailField = value
+        End Set
+    End Property
+    
+    Public Property Website() As String
+        Get
+            Return Me.websiteField
+        End Get
+        Set
+            Me.websiteField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01"),  _
+ System.Xml.Serialization.XmlRootAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IsNullable:=false)>  _
+Public Class Supplier
+    
+    Private supplierIDField As String
+    
+    Private supplierTaxIDField As String
+    
+    Private companyNameField As String
+    
+    Private billingAddressField As New AddressStructure
+    
+    Public Property SupplierID() As String
+        Get
+            Return Me.supplierIDField
+        End Get
+        Set
+            Me.supplierIDField = value
+        End Set
+    End Property
+    
+    Public Property SupplierTaxID() As String
+        Get
+            Return Me.supplierTaxIDField
+        End Get
+        Set
+            Me.supplierTaxIDField = value
+        End Set
+    End Property
+    
+    Public Property CompanyName() As String
+        Get
+            Return Me.companyNameField
+        End Get
+        Set
+            Me.companyNameField = value
+        End Set
+    End Property
+    
+    Public Property BillingAddress() As AddressStructure
+        Get
+            Return Me.billingAddressField
+        End Get
+        Set
+            Me.billingAddressField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01"),  _
+ System.Xml.Serialization.XmlRootAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IsNullable:=false)>  _
+Public Class Product
+    
+    Private productTypeField As String
+    
+    Private productCodeField As String
+    
+    Private productGroupField As String
+    
+    Private productDescriptionField As String
+    
+    Private productNumberCodeField As String
+    
+    Public Property ProductType() As String
+        Get
+            Return Me.productTypeField
+        End Get
+        Set
+            Me.productTypeField = value
+        End Set
+    End Property
+    
+    Public Property ProductCode() As String
+        Get
+            Return Me.productCodeField
+        End Get
+        Set
+            Me.productCodeField = value
+        End Set
+    End Property
+    
+    Public Property ProductGroup() As String
+        Get
+            Return Me.productGroupField
+        End Get
+        Set
+            Me.productGroupField = value
+        End Set
+    End Property
+    
+    Public Property ProductDescription() As String
+        Get
+            Return Me.productDescriptionField
+        End Get
+        Set
+            Me.productDescriptionField = value
+        End Set
+    End Property
+    
+    Public Property ProductNumberCode() As String
+        Get
+            Return Me.productNumberCodeField
+        End Get
+        Set
+            Me.productNumberCodeField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01")>  _
+Public Class AuditFileGeneralLedgerEntries
+    
+    Private numberOfEntriesField As String
+    
+    Private totalDebitField As Decimal
+    
+    Private totalCreditField As Decimal
+    
+    Private journalField() As AuditFileGeneralLedgerEntriesJournal
+    
+    <System.Xml.Serialization.XmlElementAttribute(DataType:="integer")>  _
+    Public Property NumberOfEntries() As String
+        Get
+            Return Me.numberOfEntriesField
+        End Get
+        Set
+            Me.numberOfEntriesField = value
+        End Set
+    End Property
+    
+    Public Property TotalDebit() As Decimal
+        Get
+            Return Me.totalDebitField
+        End Get
+        Set
+            Me.totalDebitField = value
+        End Set
+    End Property
+    
+    Public Property TotalCredit() As Decimal
+        Get
+            Return Me.totalCreditField
+        End Get
+        Set
+            Me.totalCreditField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlElementAttribute("Journal")>  _
+    Public Property Journal() As AuditFileGeneralLedgerEntriesJournal()
+        Get
+            Return Me.journalField
+        End Get
+        Set
+            Me.journalField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01")>  _
+Public Class AuditFileGeneralLedgerEntriesJournalTransactionLine
+    
+    Private recordIDField As String
+    
+    Private accountIDField As String
+    
+    Private systemEntryDateField As Date
+    
+    Private descriptionField As String
+    
+    Private itemField As Decimal
+    
+    Private itemElementNameField As ItemChoiceType
+    
+    Public Property RecordID() As String
+        Get
+            Return Me.recordIDField
+        End Get
+        Set
+            Me.recordIDField = value
+        End Set
+    End Property
+    
+    Public Property AccountID() As String
+        Get
+            Return Me.accountIDField
+        End Get
+        Set
+            Me.accountIDField = value
+        End Set
+    End Property
+    
+    Public Property SystemEntryDate() As Date
+        Get
+            Return Me.systemEntryDateField
+        End Get
+        Set
+            Me.systemEntryDateField = value
+        End Set
+    End Property
+    
+    Public Property Description() As String
+        Get
+            Return Me.descriptionField
+        End Get
+        Set
+            Me.descriptionField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlElementAttribute("CreditAmount", GetType(System.Decimal)),  _
+     System.Xml.Serialization.XmlElementAttribute("DebitAmount", GetType(System.Decimal)),  _
+     System.Xml.Serialization.XmlChoiceIdentifierAttribute("ItemElementName")>  _
+    Public Property Item() As Decimal
+        Get
+            Return Me.itemField
+        End Get
+        Set
+            Me.itemField = value
+        End Set
+    End Property
+    
+    <System.Xml.Serialization.XmlIgnoreAttribute()>  _
+    Public Property ItemElementName() As ItemChoiceType
+        Get
+            Return Me.itemElementNameField
+        End Get
+        Set
+            Me.itemElementNameField = value
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IncludeInSchema:=false)>  _
+Public Enum ItemChoiceType
+    
+    CreditAmount
+    
+    DebitAmount
+End Enum
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.42"),  _
+ System.SerializableAttribute(),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:OECD:StandardAuditFile-Tax:PT_1.00_01", IncludeInSchema:=false)>  _
+Public Enum ItemChoiceType1
+    
+    CurrencyCreditAmount
+    
+    CurrencyDebitAmount
+End Enum
