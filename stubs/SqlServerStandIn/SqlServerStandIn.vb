@@ -248,8 +248,8 @@ Module StandIn
                         Dim Centimos As Long = If(Tamanho = 4, BitConverter.ToInt32(B, 0), (CLng(BitConverter.ToInt32(B, 0)) << 32) Or BitConverter.ToUInt32(B, 4))
                         Return CDbl(Centimos / 10000D)
                     Case Else
-                        If Tamanho = 4 Then Return TextoData(New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(B, 0)).AddMinutes(BitConverter.ToUInt16(B, 2)))
-                        Return TextoData(New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(B, 0)).AddMilliseconds(BitConverter.ToUInt32(B, 4) * 10 / 3))
+                        If Tamanho = 4 Then Return DataParametro(New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(B, 0)).AddMinutes(BitConverter.ToUInt16(B, 2)))
+                        Return DataParametro(New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(B, 0)).AddMilliseconds(BitConverter.ToUInt32(B, 4) * 10 / 3))
                 End Select
             Case &H6A, &H6C ' DECIMALN, NUMERICN
                 R.ReadByte()
@@ -497,6 +497,14 @@ Module StandIn
             Visto = True
         Next
         Return If(Visto, Resultado, TipoColuna.Texto)
+    End Function
+
+    ''' <summary>
+    ''' Dates are kept as text, so a date parameter is compared as text: yyyy-mm-dd at midnight,
+    ''' as the scripts write dates, else yyyy-mm-dd hh:mm:ss.
+    ''' </summary>
+    Private Function DataParametro(ByVal Data As Date) As String
+        Return If(Data.TimeOfDay = TimeSpan.Zero, Data.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture), TextoData(Data))
     End Function
 
     Private Function TextoData(ByVal Data As Date) As String
