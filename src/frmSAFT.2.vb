@@ -477,8 +477,8 @@ Partial Public Class frmSAFT
             End With
             With Masters.TaxType(0)
                 .Description = "IVACON"
-                ' Four slots, indexes 0 to 3.
-                ReDim Preserve .TaxCodeDetails(3)
+                ' Five slots, indexes 0 to 4.
+                ReDim Preserve .TaxCodeDetails(4)
 
                 With Me.BarraV
                     .Value += 1
@@ -534,8 +534,8 @@ Partial Public Class frmSAFT
                 With Me.BarraV
                     .Value += 1
                 End With
-                .TaxCodeDetails(3) = New MasterFilesTaxTableTaxTypeTaxCodeDetails
-                With .TaxCodeDetails(3)
+                .TaxCodeDetails(4) = New MasterFilesTaxTableTaxTypeTaxCodeDetails
+                With .TaxCodeDetails(4)
                     .TaxCode = "5"
                     .Description = "Outras"
                     ' With the flag False, this entry is written without a TaxPercentage element.
