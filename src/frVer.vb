@@ -21,6 +21,7 @@ Public Class frVer
         Me.Text = Ficheiro
         Texto.Text = System.IO.File.ReadAllText(Ficheiro)
         Me.Show()
+        Texto.Select(0, 0)
         Me.Activate()
     End Sub
 
