@@ -78,6 +78,7 @@ Partial Public Class frmSAFT
         Dim Credito As Decimal
         Dim Saldo As Decimal
         Dim Entidade As String
+        Dim Entradas As Integer = 0
         Dim SQLResultado As Boolean = True
 
         For Each Registo As Object In Item
@@ -191,8 +192,9 @@ Partial Public Class frmSAFT
                     End If
                 Next
                 Diario.Transaction = Transaccoes.ToArray()
-                Movimentos.NumberOfEntries = CStr(CInt("0" & Movimentos.NumberOfEntries) + Transaccoes.Count)
+                Entradas += Transaccoes.Count
             Next
+            Movimentos.NumberOfEntries = CStr(Entradas)
             Movimentos.Journal = Diarios.ToArray()
         Catch SQLEX As SqlClient.SqlException
             SQLResultado = False
