@@ -305,6 +305,7 @@ Partial Public Class frmSAFT
                 writer.Close()
             Catch exIO As System.IO.IOException
                 MsgBox("Erro IO:" & exIO.Message)
+                writer.Close()
                 Res = False
             Catch exXML As System.Xml.XmlException
                 MsgBox("Erro XML:" & exXML.Message)

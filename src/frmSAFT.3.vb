@@ -75,7 +75,7 @@ Partial Public Class frmSAFT
                     .ProductNumberCode = "" & reader.GetValue(reader.GetOrdinal("EAN"))
                     .ProductType = "" & reader.GetValue(reader.GetOrdinal("SAFT"))
                 End With
-                ReDim Preserve Item(Item.Length + 1)
+                ReDim Preserve Item(Item.Length)
                 Item(Item.Length - 1) = ProductItem
             Loop
             '----------------------------------------
@@ -92,7 +92,7 @@ Partial Public Class frmSAFT
                 .ProductNumberCode = "P:-1"
                 .ProductType = "O"
             End With
-            ReDim Preserve Item(Item.Length + 1)
+            ReDim Preserve Item(Item.Length)
             Item(Item.Length - 1) = ProductItem
             SQL = " SELECT IdTipoCC, CodTipoCC, DescTipoCC, " & _
                                " ISNULL(DescGrupoRefCC,'#Não Preenchida#') as Grupo, " & _
@@ -121,7 +121,7 @@ Partial Public Class frmSAFT
                     .ProductNumberCode = CStr(reader.GetValue(reader.GetOrdinal("EAN")))
                     .ProductType = CStr(reader.GetValue(reader.GetOrdinal("SAFT")))
                 End With
-                ReDim Preserve Item(Item.Length + 1)
+                ReDim Preserve Item(Item.Length)
                 Item(Item.Length - 1) = ProductItem
             Loop
             reader.Close()
@@ -137,7 +137,7 @@ Partial Public Class frmSAFT
                 .ProductNumberCode = "R:-1"
                 .ProductType = "O"
             End With
-            ReDim Preserve Item(Item.Length + 1)
+            ReDim Preserve Item(Item.Length)
             Item(Item.Length - 1) = ProductItem
         Catch SQLEX As SqlException
             SQLResultado = False
@@ -148,6 +148,11 @@ Partial Public Class frmSAFT
         Catch EX As Exception
             SQLResultado = False
             MsgBox("Erro em Produtos:" & EX.Message)
+        Finally
+            ' Closes the reader on every path, so that a failed read leaves m_Conn free for the
+            ' next command.
+            If reader IsNot Nothing Then reader.Close()
+            Cmd2.Dispose()
         End Try
         ' Resets the bar so the next phase starts from zero.
         BarraV.Value = 0
@@ -224,7 +229,7 @@ Partial Public Class frmSAFT
                         .Country = "" & reader.GetValue(reader.GetOrdinal("Country"))
                     End With
                 End With
-                ReDim Preserve Item(Item.Length + 1)
+                ReDim Preserve Item(Item.Length)
                 Item(Item.Length - 1) = CustomerItem
             Loop
             reader.Close()
@@ -237,6 +242,11 @@ Partial Public Class frmSAFT
         Catch EX As Exception
             SQLResultado = False
             MsgBox("Erro em Clientes:" & EX.Message)
+        Finally
+            ' Closes the reader on every path, so that a failed read leaves m_Conn free for the
+            ' next command.
+            If reader IsNot Nothing Then reader.Close()
+            Cmd2.Dispose()
         End Try
         BarraV.Value = 0
         Return SQLResultado

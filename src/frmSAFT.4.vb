@@ -190,7 +190,7 @@ Partial Public Class frmSAFT
                                     .Country = "" & Dr.GetValue(Dr.GetOrdinal("Country"))
                                 End With
                             End With
-                            ReDim Preserve Item(Item.Length + 1)
+                            ReDim Preserve Item(Item.Length)
                             Item(Item.Length - 1) = Cliente
                         Else
                             .CustomerID = ClienteID.ToString
@@ -295,7 +295,7 @@ Partial Public Class frmSAFT
                         Docs(0).Invoice = Docum
                     Else
                         Docum = Docs(0).Invoice
-                        ReDim Preserve Docum(Docs(0).Invoice.Length + 1)
+                        ReDim Preserve Docum(Docs(0).Invoice.Length)
                         Docs(0).Invoice = Docum
                     End If
                     Docs(0).Invoice(Docs(0).Invoice.Length - 1) = Constante
@@ -384,7 +384,7 @@ Partial Public Class frmSAFT
                                     .Country = "" & Dr.GetValue(Dr.GetOrdinal("Country"))
                                 End With
                             End With
-                            ReDim Preserve Item(Item.Length + 1)
+                            ReDim Preserve Item(Item.Length)
                             Item(Item.Length - 1) = Cliente
                         Else
                             .CustomerID = ClienteID.ToString
@@ -446,7 +446,7 @@ Partial Public Class frmSAFT
                         Docs(0).Invoice = Docum
                     Else
                         Docum = Docs(0).Invoice
-                        ReDim Preserve Docum(Docs(0).Invoice.Length + 1)
+                        ReDim Preserve Docum(Docs(0).Invoice.Length)
                         Docs(0).Invoice = Docum
                     End If
                     Docs(0).Invoice(Docs(0).Invoice.Length - 1) = Constante
@@ -476,6 +476,10 @@ Partial Public Class frmSAFT
         Catch ex As Exception
             PreencherDocumentos = False
             MsgBox("Erro em Documentos:" & ex.Message)
+        Finally
+            ' A failed check returns with its reader still open; closing it here leaves m_Conn free
+            ' for the next command.
+            If Dr IsNot Nothing Then Dr.Close()
         End Try
 
     End Function

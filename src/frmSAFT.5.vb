@@ -223,7 +223,7 @@ Partial Public Class frmSAFT
                         End With
                         ' Each such customer is appended to Item for the caller's customer list;
                         ' one is added per document, so the same pair can appear more than once.
-                        ReDim Preserve Item(Item.Length + 1)
+                        ReDim Preserve Item(Item.Length)
                         Item(Item.Length - 1) = Cliente
 
                     Else
@@ -324,7 +324,7 @@ Partial Public Class frmSAFT
                     ReDim Docs(0).Invoice(0)
                 Else
                     ' Growth step for the invoice array, run once per document read.
-                    ReDim Preserve Docs(0).Invoice(Docs(0).Invoice.Length + 1)
+                    ReDim Preserve Docs(0).Invoice(Docs(0).Invoice.Length)
                 End If
 
                 ' Vai copiando
@@ -398,7 +398,7 @@ Partial Public Class frmSAFT
                             .BillingAddress.PostalCode = "" & Reader.GetValue(Reader.GetOrdinal("CPostalEntidade"))
                             .BillingAddress.Country = "" & Reader.GetValue(Reader.GetOrdinal("Country"))
                         End With
-                        ReDim Preserve Item(Item.Length + 1)
+                        ReDim Preserve Item(Item.Length)
                         Item(Item.Length - 1) = Cliente
 
                     Else
@@ -481,7 +481,7 @@ Partial Public Class frmSAFT
                 If Docs(0).Invoice Is Nothing Then
                     ReDim Docs(0).Invoice(0)
                 Else
-                    ReDim Preserve Docs(0).Invoice(Docs(0).Invoice.Length + 1)
+                    ReDim Preserve Docs(0).Invoice(Docs(0).Invoice.Length)
                 End If
 
                 ' Vai copiando
@@ -513,6 +513,10 @@ Partial Public Class frmSAFT
         Catch ex As Exception
             PreencherDocumentosX_off = False
             MsgBox("Erro em Documentos:" & ex.Message)
+        Finally
+            ' A failed check returns with its reader still open; closing it here leaves m_Conn free
+            ' for the next command.
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
     End Function
 

@@ -73,7 +73,8 @@ Public Class FacturacaoTestes
             ({"UPDATE TipoDocumento SET TipoCCDoc = 3 WHERE IdTipoDoc = 2"}, "O tipo de documento 2 (NC) está no lado do crédito da conta corrente.", False),
             ({"UPDATE TipoDocumento SET TipoCCDoc = 2 WHERE IdTipoDoc = 4"}, "O tipo de documento 4 (ND) está no lado do débito da conta corrente.", False),
             ({"UPDATE LinhaDocumento SET TotLinhaDoc = 11 WHERE IdLinhaDoc = 1"}, "Ficheiro SAF-T Gerado com sucesso.", True),
-            ({"DROP TABLE LinhaDocumento"}, "Erro SQL em Linhas:", False)}
+            ({"DROP TABLE LinhaDocumento"}, "Erro SQL em Linhas:", False),
+            ({"UPDATE TipoLinhaCC SET DescTipoCC = NULL WHERE IdTipoCC = 2"}, "Erro em Produtos:", False)}
         For Each Caso In Casos
             Dim Form As SAFT.frmSAFT = Abrir(NovaBase("facturacao", Caso.Item1), "FACT")
             Dim Mensagens As List(Of String) = Criar(Form, Inicio, Fim)
@@ -82,6 +83,8 @@ Public Class FacturacaoTestes
             If Caso.Item3 Then
                 Assert.Contains("<ERRO>" & vbCrLf & "    Documento  :FT A/1" & vbCrLf & "    Mercadoria :65.000<>66.000" & vbCrLf & "</ERRO>", Form.Info.Text)
             End If
+            ' Trying again gives the same message: the failed try left the connection free.
+            Assert.StartsWith(Caso.Item2, Dialogos(Sub() Form.btn_Saft.PerformClick()).Single())
             Form.Dispose()
         Next
     End Sub
