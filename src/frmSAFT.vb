@@ -1,394 +1,629 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Imports System
+Imports System.Windows.Forms
+Imports System.IO
+
 Partial Public Class frmSAFT
     Inherits System.Windows.Forms.Form
 
-#Region "Variaveis Globais"
-
-    Private m_Connect As String
-    Private m_Code As String
-
-    Private TypeFile As TipoDeFicheiroSAFT
-
-#End Region
-
-#Region "Variaveis Privadas"
-    Private dados As ClsRead
-
-    Private m_Conn As System.Data.SqlClient.SqlConnection
-    Private m_ver As frVer
-
-    Private m_CodAPP As String
-
-    Private TotalErros As Integer
+    Public Sub New(ByVal sConnect As String, ByVal CodSAFT As String, ByVal Controlo As String)
+        ' This call is required by the Windows Form Designer.
+        InitializeComponent()
+        ' Add any initialization after the InitializeComponent() call.
+        m_Connect = sConnect
+        m_Code = Controlo
 
 
-#End Region
+        Dim txt As String = ""
 
-    'Form overrides dispose to clean up the component list.
-    <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing AndAlso components IsNot Nothing Then
-            ' Disposing the container also disposes Tm_Load, which was created with it, so the
-            ' timer cannot tick after the form is gone.
-            components.Dispose()
+        ' The version shown in the title is built as Major.Minor.Build.Revision, for example
+        ' 1.2.0.5.
+        With My.Application.Info.Version
+            txt = .Major & "." & .Minor & "." & .Build & "." & .Revision
+        End With
+
+
+
+
+        Me.m_CodAPP = CodSAFT
+        ' Only the exact code "CTB" selects the accounting file; any other value produces the
+        ' invoicing file.
+        If CodSAFT = "CTB" Then
+            Me.Text = "Produzir Ficheiro SAF-T Contabilidade v" & txt
+            Me.TypeFile = TipoDeFicheiroSAFT.Contabilidade
+        Else
+            Me.Text = "Produzir Ficheiro SAF-T Facturação v" & txt
+            Me.TypeFile = TipoDeFicheiroSAFT.Facturacao
         End If
-        MyBase.Dispose(disposing)
+
+
+        m_ver = Nothing
     End Sub
 
-    'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' These buttons stay disabled until Iniciar has finished.
+        btn_Close.Enabled = False
+        btn_File.Enabled = False
+        btn_Saft.Enabled = False
 
-    'NOTE: The following procedure is required by the Windows Form Designer
-    'It can be modified using the Windows Form Designer.  
-    'Do not modify it using the code editor.
-    <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent()
-        Me.components = New System.ComponentModel.Container
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSAFT))
-        Me.NomeFile = New System.Windows.Forms.TextBox
-        Me.BarraP = New System.Windows.Forms.ProgressBar
-        Me.oSaveFile = New System.Windows.Forms.SaveFileDialog
-        Me.btn_Saft = New System.Windows.Forms.Button
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.DataInicial = New System.Windows.Forms.DateTimePicker
-        Me.Label2 = New System.Windows.Forms.Label
-        Me.Label3 = New System.Windows.Forms.Label
-        Me.DataFinal = New System.Windows.Forms.DateTimePicker
-        Me.btn_Close = New System.Windows.Forms.Button
-        Me.btn_File = New System.Windows.Forms.Button
-        Me.Label4 = New System.Windows.Forms.Label
-        Me.Panel1 = New System.Windows.Forms.Panel
-        Me.Labelerr = New System.Windows.Forms.Label
-        Me.Info = New System.Windows.Forms.TextBox
-        Me.BarraV = New System.Windows.Forms.ProgressBar
-        Me.ListaDocs = New System.Windows.Forms.ListView
-        Me.Codigo = New System.Windows.Forms.ColumnHeader
-        Me.Designação = New System.Windows.Forms.ColumnHeader
-        Me.SAFT = New System.Windows.Forms.ColumnHeader
-        Me.lblEmpresa = New System.Windows.Forms.Label
-        Me.Tm_Load = New System.Windows.Forms.Timer(Me.components)
-        Me.btn_validar = New System.Windows.Forms.Button
-        Me.btn_analizar = New System.Windows.Forms.Button
-        Me.Ajuda = New System.Windows.Forms.HelpProvider
-        Me.Panel1.SuspendLayout()
-        Me.SuspendLayout()
-        '
-        'NomeFile
-        '
-        Me.NomeFile.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NomeFile.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
-        Me.NomeFile.Enabled = False
-        Me.NomeFile.Location = New System.Drawing.Point(97, 363)
-        Me.NomeFile.Name = "NomeFile"
-        Me.NomeFile.Size = New System.Drawing.Size(491, 20)
-        Me.NomeFile.TabIndex = 1
-        '
-        'BarraP
-        '
-        Me.BarraP.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BarraP.Location = New System.Drawing.Point(6, 289)
-        Me.BarraP.Name = "BarraP"
-        Me.BarraP.Size = New System.Drawing.Size(621, 12)
-        Me.BarraP.TabIndex = 5
-        '
-        'btn_Saft
-        '
-        Me.btn_Saft.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btn_Saft.Enabled = False
-        Me.btn_Saft.Image = CType(resources.GetObject("btn_Saft.Image"), System.Drawing.Image)
-        Me.btn_Saft.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btn_Saft.Location = New System.Drawing.Point(8, 389)
-        Me.btn_Saft.Name = "btn_Saft"
-        Me.btn_Saft.Size = New System.Drawing.Size(227, 50)
-        Me.btn_Saft.TabIndex = 7
-        Me.btn_Saft.Text = "Criar Ficheiro SAF-T"
-        Me.btn_Saft.UseVisualStyleBackColor = True
-        '
-        'Label1
-        '
-        Me.Label1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(5, 366)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(90, 13)
-        Me.Label1.TabIndex = 8
-        Me.Label1.Text = "Nome do Ficheiro"
-        '
-        'DataInicial
-        '
-        Me.DataInicial.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.DataInicial.CustomFormat = "yyyy-MM-dd"
-        Me.DataInicial.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.DataInicial.Location = New System.Drawing.Point(97, 341)
-        Me.DataInicial.MinDate = New Date(1900, 1, 1, 0, 0, 0, 0)
-        Me.DataInicial.Name = "DataInicial"
-        Me.DataInicial.Size = New System.Drawing.Size(84, 20)
-        Me.DataInicial.TabIndex = 9
-        '
-        'Label2
-        '
-        Me.Label2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(5, 345)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(80, 13)
-        Me.Label2.TabIndex = 10
-        Me.Label2.Text = "Exportar do Dia"
-        '
-        'Label3
-        '
-        Me.Label3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(187, 345)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(22, 13)
-        Me.Label3.TabIndex = 11
-        Me.Label3.Text = "até"
-        '
-        'DataFinal
-        '
-        Me.DataFinal.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.DataFinal.CustomFormat = "yyyy-MM-dd"
-        Me.DataFinal.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.DataFinal.Location = New System.Drawing.Point(215, 341)
-        Me.DataFinal.MinDate = New Date(2007, 1, 1, 0, 0, 0, 0)
-        Me.DataFinal.Name = "DataFinal"
-        Me.DataFinal.Size = New System.Drawing.Size(84, 20)
-        Me.DataFinal.TabIndex = 12
-        '
-        'btn_Close
-        '
-        Me.btn_Close.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btn_Close.Image = CType(resources.GetObject("btn_Close.Image"), System.Drawing.Image)
-        Me.btn_Close.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btn_Close.Location = New System.Drawing.Point(531, 389)
-        Me.btn_Close.Name = "btn_Close"
-        Me.btn_Close.Size = New System.Drawing.Size(109, 50)
-        Me.btn_Close.TabIndex = 13
-        Me.btn_Close.Text = "Fechar"
-        Me.btn_Close.UseVisualStyleBackColor = True
-        '
-        'btn_File
-        '
-        Me.btn_File.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btn_File.Image = CType(resources.GetObject("btn_File.Image"), System.Drawing.Image)
-        Me.btn_File.Location = New System.Drawing.Point(592, 348)
-        Me.btn_File.Name = "btn_File"
-        Me.btn_File.Size = New System.Drawing.Size(48, 35)
-        Me.btn_File.TabIndex = 6
-        Me.btn_File.UseVisualStyleBackColor = True
-        '
-        'Label4
-        '
-        Me.Label4.AutoSize = True
-        Me.Label4.Location = New System.Drawing.Point(5, 9)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(99, 13)
-        Me.Label4.TabIndex = 14
-        Me.Label4.Text = "Dados da empresa "
-        '
-        'Panel1
-        '
-        Me.Panel1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Panel1.Controls.Add(Me.Labelerr)
-        Me.Panel1.Controls.Add(Me.Info)
-        Me.Panel1.Controls.Add(Me.BarraV)
-        Me.Panel1.Controls.Add(Me.ListaDocs)
-        Me.Panel1.Controls.Add(Me.lblEmpresa)
-        Me.Panel1.Controls.Add(Me.BarraP)
-        Me.Panel1.Location = New System.Drawing.Point(8, 25)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(634, 317)
-        Me.Panel1.TabIndex = 15
-        '
-        'Labelerr
-        '
-        Me.Labelerr.BackColor = System.Drawing.SystemColors.Desktop
-        Me.Labelerr.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Labelerr.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.Labelerr.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Labelerr.ForeColor = System.Drawing.SystemColors.Window
-        Me.Labelerr.Location = New System.Drawing.Point(6, 166)
-        Me.Labelerr.Name = "Labelerr"
-        Me.Labelerr.Size = New System.Drawing.Size(621, 17)
-        Me.Labelerr.TabIndex = 17
-        Me.Labelerr.Text = "Evolução do Processo"
-        '
-        'Info
-        '
-        Me.Ajuda.SetHelpKeyword(Me.Info, "10004")
-        Me.Ajuda.SetHelpNavigator(Me.Info, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.Ajuda.SetHelpString(Me.Info, "")
-        Me.Info.Location = New System.Drawing.Point(6, 186)
-        Me.Info.Multiline = True
-        Me.Info.Name = "Info"
-        Me.Info.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.Ajuda.SetShowHelp(Me.Info, True)
-        Me.Info.Size = New System.Drawing.Size(621, 97)
-        Me.Info.TabIndex = 3
-        '
-        'BarraV
-        '
-        Me.BarraV.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.BarraV.Location = New System.Drawing.Point(6, 300)
-        Me.BarraV.Name = "BarraV"
-        Me.BarraV.Size = New System.Drawing.Size(621, 10)
-        Me.BarraV.TabIndex = 16
-        '
-        'ListaDocs
-        '
-        Me.ListaDocs.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ListaDocs.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.Codigo, Me.Designação, Me.SAFT})
-        Me.ListaDocs.FullRowSelect = True
-        Me.Ajuda.SetHelpKeyword(Me.ListaDocs, "10005")
-        Me.ListaDocs.Location = New System.Drawing.Point(291, 3)
-        Me.ListaDocs.Name = "ListaDocs"
-        Me.Ajuda.SetShowHelp(Me.ListaDocs, True)
-        Me.ListaDocs.Size = New System.Drawing.Size(336, 160)
-        Me.ListaDocs.TabIndex = 1
-        Me.ListaDocs.UseCompatibleStateImageBehavior = False
-        Me.ListaDocs.View = System.Windows.Forms.View.Details
-        '
-        'Codigo
-        '
-        Me.Codigo.Text = "Código"
-        Me.Codigo.Width = 50
-        '
-        'Designação
-        '
-        Me.Designação.Text = "Designação"
-        Me.Designação.Width = 160
-        '
-        'SAFT
-        '
-        Me.SAFT.Text = "SAFT"
-        Me.SAFT.Width = 80
-        '
-        'lblEmpresa
-        '
-        Me.lblEmpresa.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lblEmpresa.BackColor = System.Drawing.Color.LightBlue
-        Me.lblEmpresa.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.lblEmpresa.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblEmpresa.Location = New System.Drawing.Point(6, 3)
-        Me.lblEmpresa.Name = "lblEmpresa"
-        Me.lblEmpresa.Size = New System.Drawing.Size(280, 160)
-        Me.lblEmpresa.TabIndex = 0
-        Me.lblEmpresa.Text = "Carregar dados, aguarde um momento p.f."
-        '
-        'Tm_Load
-        '
-        Me.Tm_Load.Interval = 50
-        '
-        'btn_validar
-        '
-        Me.btn_validar.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btn_validar.Image = CType(resources.GetObject("btn_validar.Image"), System.Drawing.Image)
-        Me.btn_validar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btn_validar.Location = New System.Drawing.Point(241, 389)
-        Me.btn_validar.Name = "btn_validar"
-        Me.btn_validar.Size = New System.Drawing.Size(139, 50)
-        Me.btn_validar.TabIndex = 17
-        Me.btn_validar.Text = "Verificar"
-        Me.btn_validar.UseVisualStyleBackColor = True
-        '
-        'btn_analizar
-        '
-        Me.btn_analizar.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btn_analizar.Image = CType(resources.GetObject("btn_analizar.Image"), System.Drawing.Image)
-        Me.btn_analizar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btn_analizar.Location = New System.Drawing.Point(386, 389)
-        Me.btn_analizar.Name = "btn_analizar"
-        Me.btn_analizar.Size = New System.Drawing.Size(139, 50)
-        Me.btn_analizar.TabIndex = 18
-        Me.btn_analizar.Text = "Analizar"
-        Me.btn_analizar.UseVisualStyleBackColor = True
-        '
-        'Ajuda
-        '
-        Me.Ajuda.HelpNamespace = "C:\Projectos\2007\Helps\helpCopiaZip\HtmlHelp\helpCopiaZip.chm"
-        '
-        'frmSAFT
-        '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(649, 444)
-        Me.Controls.Add(Me.btn_analizar)
-        Me.Controls.Add(Me.btn_validar)
-        Me.Controls.Add(Me.Panel1)
-        Me.Controls.Add(Me.Label4)
-        Me.Controls.Add(Me.btn_Close)
-        Me.Controls.Add(Me.DataFinal)
-        Me.Controls.Add(Me.Label3)
-        Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.DataInicial)
-        Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.btn_Saft)
-        Me.Controls.Add(Me.btn_File)
-        Me.Controls.Add(Me.NomeFile)
-        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.KeyPreview = True
-        Me.MaximizeBox = False
-        Me.MinimizeBox = False
-        Me.Name = "frmSAFT"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Form1"
-        Me.Panel1.ResumeLayout(False)
-        Me.Panel1.PerformLayout()
-        Me.ResumeLayout(False)
-        Me.PerformLayout()
+
+        ' Iniciar runs from the timer so the form is shown before the file read and database work
+        ' begin.
+        Tm_Load.Enabled = True
+    End Sub
+
+    Private Sub Iniciar()
+
+
+
+        ' The timer is stopped first so Iniciar runs only once.
+        Tm_Load.Enabled = False
+
+        Dim TodosFoi As Boolean = True
+        dados = New ClsRead(My.Application.Info.DirectoryPath, m_Code)
+        ' The default period runs from January 1 of the current year to today. Accounting later
+        ' moves the start to January 1 of AnoCTB.
+        DataInicial.Value = DateSerial(Now.Year, 1, 1)
+        DataFinal.Value = Now
+
+
+        With dados
+            If .ReadFile Then
+                lblEmpresa.Text = .Empresa
+                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .Morada
+                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .Cidade
+                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .CPostal
+                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .Pais
+                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "NIPC:" & .NIF
+                Try
+                    Dim coluna As ColumnHeader
+                    ' m_Conn is left open because LoadDocumentosCTB and LoadDocumentosFact create
+                    ' their commands on it.
+                    m_Conn = New SqlClient.SqlConnection(m_Connect)
+                    m_Conn.Open()
+                    With ListaDocs
+                        ' ListView.Clear removes the columns as well as the items, so all three
+                        ' columns are added again.
+                        .Clear()
+                        coluna = New ColumnHeader()
+                        coluna.Text = "Código"
+                        coluna.Width = 50
+                        coluna.TextAlign = HorizontalAlignment.Left
+                        .Columns.Add(coluna)
+                        coluna = New ColumnHeader()
+                        coluna.Text = "Designação"
+                        coluna.Width = 170
+                        coluna.TextAlign = HorizontalAlignment.Left
+                        .Columns.Add(coluna)
+                        coluna = New ColumnHeader()
+                        coluna.Text = "SAFT"
+                        coluna.Width = 80
+                        coluna.TextAlign = HorizontalAlignment.Left
+                        .Columns.Add(coluna)
+
+                        ' TypeFile was fixed in the constructor: only "CTB" selects accounting.
+                        If TypeFile = TipoDeFicheiroSAFT.Contabilidade Then
+                            lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "ANO:" & dados.AnoCTB
+                            DataInicial.Value = DateSerial(dados.AnoCTB, 1, 1)
+                            LoadDocumentosCTB()
+                        Else
+                            LoadDocumentosFact()
+                        End If
+                    End With
+
+
+                Catch ex As System.Data.SqlClient.SqlException
+                    lblEmpresa.Text = "Abrir Ligação:" & ex.Message
+                    TodosFoi = False
+                Catch ex As System.Exception
+                    lblEmpresa.Text = "Ligar:" & ex.Message
+                    TodosFoi = False
+                End Try
+            Else
+                lblEmpresa.Text = .Mensagem
+                TodosFoi = False
+            End If
+        End With
+
+
+        btn_File.Enabled = True
+        btn_Close.Enabled = True
+
+        ' Close is always enabled so the user can leave after a failed start. Choosing a file
+        ' requires the company data and the connection to have loaded.
+        If TodosFoi = False Then
+            btn_File.Enabled = False
+        Else
+            ' The start date is fixed for accounting and editable only for invoicing.
+            DataInicial.Enabled = (Me.TypeFile = TipoDeFicheiroSAFT.Facturacao)
+            DataFinal.Enabled = True
+            btn_File.Enabled = True
+        End If
+        ' Analysing and validating stay off until an output file is chosen.
+        btn_analizar.Enabled = False
+        btn_validar.Enabled = False
+    End Sub
+
+
+    Private Sub LoadDocumentosFact()
+        Dim myCmd As SqlClient.SqlCommand
+        Dim myReader As SqlClient.SqlDataReader = Nothing
+        Dim conStrBuilder As New System.Data.SqlClient.SqlConnectionStringBuilder(m_Connect)
+        ' The connection's "Connect Timeout" is reused as the command timeout in seconds. The
+        ' builder returns 15 when the string omits it. The "" & turns the object into a string,
+        ' which VB then converts to Integer.
+        Dim dbTimeout As Integer = "" & conStrBuilder("Connect Timeout")
+
+
+        myCmd = m_Conn.CreateCommand()
+
+        Dim cod As String = ""
+        Dim nome As String = ""
+        Dim tipoSaft As String = ""
+
+        Dim sAfixos() As String = New String(1) {}
+
+
+        ' Only document types with DestTipoDoc = 1, TipoCCDoc > 0 and SAFTTipoDoc from 1 to 8 are
+        ' listed. The CASE turns the code into the label shown in the SAFT column.
+        Dim sSQL As String = "SELECT CodTipoDoc as Codigo, DesTipoDoc as Designacao, " _
+        & " CASE T.SAFTTipoDoc " _
+        & " WHEN 1 THEN 'Factura' " _
+        & " WHEN 2 THEN 'Nota de Débito' " _
+        & " WHEN 3 THEN 'Ali.Imobilizado' " _
+        & " WHEN 4 THEN 'Nota de Crédito' " _
+        & " WHEN 5 THEN 'Talão de Devolução' " _
+        & " WHEN 6 THEN 'Devolução Imobilizado' " _
+        & " WHEN 7 THEN 'Venda a Dinheiro' " _
+        & " WHEN 8 THEN 'Talão de Venda' ELSE '' END AS SAFT " _
+        & " FROM TipoDocumento AS T " _
+        & " WHERE DestTipoDoc = 1 AND ( " _
+        & " TipoCCDoc > 0 " _
+    & " AND SAFTTipoDoc IN ( 1,2,3,4,5,6,7,8) ) "
+
+
+        Try
+            With myCmd
+                .CommandText = sSQL
+                .CommandTimeout = dbTimeout
+                .CommandType = Data.CommandType.Text
+                myReader = .ExecuteReader()
+            End With
+
+            Dim item As ListViewItem = Nothing
+            Dim subItem As ListViewItem.ListViewSubItem = Nothing
+
+            While myReader.Read = True
+                ' Concatenating with "" turns a DBNull column into an empty string instead of an
+                ' exception.
+                cod = "" & myReader.GetValue(myReader.GetOrdinal("Codigo"))
+                nome = "" & myReader.GetValue(myReader.GetOrdinal("Designacao"))
+                tipoSaft = "" & myReader.GetValue(myReader.GetOrdinal("SAFT"))
+                item = New ListViewItem
+                item.Text = cod
+                subItem = New ListViewItem.ListViewSubItem
+                subItem.Text = nome
+                item.SubItems.Add(subItem)
+
+                subItem = New ListViewItem.ListViewSubItem
+                subItem.Text = tipoSaft
+                item.SubItems.Add(subItem)
+                Me.ListaDocs.Items.Add(item)
+
+            End While
+
+            myReader.Close()
+
+        Catch ex As Exception
+            lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "ERRO: " & ex.Message
+        End Try
+
 
     End Sub
+
+    Private Sub LoadDocumentosCTB()
+        Dim myCmd As SqlClient.SqlCommand
+        Dim myReader As SqlClient.SqlDataReader = Nothing
+        Dim conStrBuilder As New System.Data.SqlClient.SqlConnectionStringBuilder(m_Connect)
+        ' Same timeout rule as in LoadDocumentosFact.
+        Dim dbTimeout As Integer = "" & conStrBuilder("Connect Timeout")
+
+
+        myCmd = m_Conn.CreateCommand()
+
+        Dim cod As String = ""
+        Dim nome As String = ""
+        Dim tipoSaft As String = ""
+
+        Dim sAfixos() As String = New String(1) {}
+
+
+        ' Every document type is listed here. The SAFT column is blank unless SaftTipoDoc is 1 or
+        ' 2.
+        Dim sSQL As String = "SELECT CodTipoDoc as Codigo, DescTipoDoc as Designacao, " _
+        & " CASE SaftTipoDoc " _
+        & " WHEN 1 THEN 'Anexo I/O' " _
+        & " WHEN 2 THEN 'Anexo P' " _
+        & " ELSE '' END AS SAFT " _
+        & " FROM TipoDocumento AS T "
+
+
+        Try
+            With myCmd
+                .CommandText = sSQL
+                .CommandTimeout = dbTimeout
+                .CommandType = Data.CommandType.Text
+                myReader = .ExecuteReader()
+            End With
+
+            Dim item As ListViewItem = Nothing
+            Dim subItem As ListViewItem.ListViewSubItem = Nothing
+
+            While myReader.Read = True
+                cod = "" & myReader.GetValue(myReader.GetOrdinal("Codigo"))
+                nome = "" & myReader.GetValue(myReader.GetOrdinal("Designacao"))
+                tipoSaft = "" & myReader.GetValue(myReader.GetOrdinal("SAFT"))
+                item = New ListViewItem
+                item.Text = cod
+                subItem = New ListViewItem.ListViewSubItem
+                subItem.Text = nome
+                item.SubItems.Add(subItem)
+
+                subItem = New ListViewItem.ListViewSubItem
+                subItem.Text = tipoSaft
+                item.SubItems.Add(subItem)
+                Me.ListaDocs.Items.Add(item)
+
+            End While
+
+            myReader.Close()
+
+        Catch ex As Exception
+            lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "ERRO: " & ex.Message
+        End Try
+
+
+    End Sub
+
+
+    Private Function WriteXML(ByVal FullNameXml As String, ByVal Ficheiro As AuditFile) As Boolean
+
+        Dim Res As Boolean = True
+        Try
+            ' Creates a Serializer
+
+            Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(AuditFile))
+
+            ' Creates a Stream to write to
+            Dim writer As New System.IO.StreamWriter(FullNameXml)
+
+            ' The inner handlers cover writing. The outer Catch covers creating the serializer and
+            ' opening the file, which replaces any existing file at that path.
+            Try
+                ' Serializes the audit file
+                serializer.Serialize(writer, Ficheiro)
+                ' Close the stream
+                writer.Close()
+            Catch exIO As System.IO.IOException
+                MsgBox("Erro IO:" & exIO.Message)
+                writer.Close()
+                Res = False
+            Catch exXML As System.Xml.XmlException
+                MsgBox("Erro XML:" & exXML.Message)
+                writer.Close()
+                Res = False
+            Catch exSchema As System.Xml.Schema.XmlSchemaValidationException
+                MsgBox("Erro Esquema:" & exSchema.Message)
+                writer.Close()
+                Res = False
+            Catch exe As Exception
+                MsgBox("Erro Geral:" & exe.Message)
+                writer.Close()
+                Res = False
+            End Try
+
+        Catch exp As Exception
+            MsgBox("Erro de Serialização:" & exp.Message)
+            Res = False
+        End Try
+        Return Res
+    End Function
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_File.Click
+        With oSaveFile
+            ' The suggested file name is built from the company NIF.
+            .FileName = "SAF-T_" & dados.NIF & ".xml"
+            .Filter = "Ficheiros XML(*.xml)|*.xml"
+
+            ' Cancelling clears the path and disables generation, so btn_Saft is only enabled with
+            ' a chosen path.
+            If (.ShowDialog() = DialogResult.OK) Then
+                Me.NomeFile.Text = .FileName
+                Me.btn_Saft.Enabled = True
+                btn_analizar.Enabled = True
+                btn_validar.Enabled = True
+            Else
+                Me.NomeFile.Text = ""
+                Me.btn_Saft.Enabled = False
+                btn_analizar.Enabled = False
+                btn_validar.Enabled = False
+            End If
+        End With
+
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Saft.Click
+        If GerarFicheiroXML() Then
+            btn_analizar.Enabled = True
+            btn_validar.Enabled = True
+        End If
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Close.Click
+        ' Close raises the form's closing events first. End then stops the whole application at
+        ' once, including any caller that opened this form.
+        Me.Close()
+        End
+    End Sub
+
     ''' <summary>
-    ''' Disabled in the designer, so only code can set the path.
+    ''' Builds the audit file in memory and writes it only when every fill step succeeds and
+    ''' TotalErros stays 0. Returns True only after WriteXML succeeds; any failure ends at Erro with
+    ''' both bars hidden and False returned.
     ''' </summary>
-    Friend WithEvents NomeFile As System.Windows.Forms.TextBox
-    Friend WithEvents BarraP As System.Windows.Forms.ProgressBar
-    Friend WithEvents oSaveFile As System.Windows.Forms.SaveFileDialog
-    ''' <summary>
-    ''' Starts disabled and must be enabled from code.
-    ''' </summary>
-    Friend WithEvents btn_Saft As System.Windows.Forms.Button
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    ''' <summary>
-    ''' DataInicial accepts dates from 1900-01-01 but DataFinal only from 2007-01-01; setting an
-    ''' earlier Value from code throws ArgumentOutOfRangeException.
-    ''' </summary>
-    Friend WithEvents DataInicial As System.Windows.Forms.DateTimePicker
-    Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents DataFinal As System.Windows.Forms.DateTimePicker
-    Friend WithEvents btn_Close As System.Windows.Forms.Button
-    Friend WithEvents btn_File As System.Windows.Forms.Button
-    Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents lblEmpresa As System.Windows.Forms.Label
-    ''' <summary>
-    ''' Created disabled; ticks every 50 ms once started.
-    ''' </summary>
-    Friend WithEvents Tm_Load As System.Windows.Forms.Timer
-    Friend WithEvents BarraV As System.Windows.Forms.ProgressBar
-    ''' <summary>
-    ''' Columns run Codigo, Designação, SAFT, so subitem indexes 0, 1 and 2 map to them.
-    ''' </summary>
-    Friend WithEvents ListaDocs As System.Windows.Forms.ListView
-    Friend WithEvents Codigo As System.Windows.Forms.ColumnHeader
-    Friend WithEvents Designação As System.Windows.Forms.ColumnHeader
-    Friend WithEvents SAFT As System.Windows.Forms.ColumnHeader
-    Friend WithEvents btn_validar As System.Windows.Forms.Button
-    Friend WithEvents btn_analizar As System.Windows.Forms.Button
-    Friend WithEvents Info As System.Windows.Forms.TextBox
-    Friend WithEvents Labelerr As System.Windows.Forms.Label
-    Friend WithEvents Ajuda As System.Windows.Forms.HelpProvider
+    Private Function GerarFicheiroXML() As Boolean
+        Dim doc As New AuditFile
+        Dim Masters As New MasterFilesTaxTable
+
+        Dim Customers() As Customer = Nothing
+        Dim Products() As Product = Nothing
+
+        IniciarInfo()
+
+        'completar o ficheiro
+
+
+        With Me.BarraP
+            ' Value is reset before Minimum and Maximum change so it stays in range. After a
+            ' second run it would otherwise keep the old count.
+            .Value = .Minimum
+            .Minimum = 0
+            .Value = 0
+            ' Invoicing makes 6 steps: one before the header, the tax table, products, customers,
+            ' documents, and the final step at Fim. Accounting makes 5 of its 7 steps. ProgressBar
+            ' throws if Value goes past Maximum, so keep this in step with the .Value += 1 calls
+            ' below.
+            .Maximum = IIf(TypeFile = TipoDeFicheiroSAFT.Facturacao, CInt(5), CInt(6)) + 1
+            .Visible = True
+
+        End With
+
+        ' The count is reset on each run. Any errors counted while filling block the write at the
+        ' check below.
+        TotalErros = 0
+
+        With Me.BarraP
+            .Value += 1
+        End With
+        With Me.BarraV
+            .Value = .Minimum
+            .Minimum = 0
+            .Value = 0
+            .Maximum = 3
+            .Visible = True
+        End With
+
+
+        'Header
+        With doc.Header
+            With Me.BarraV
+                .Value += 1
+            End With
+            .AuditFileVersion = "PT_1.00_01"
+            .ProductVersion = "1.1.1"
+            If TypeFile = TipoDeFicheiroSAFT.Facturacao Then
+                .TaxAccountingBasis = "Facturação"
+                .ProductID = "Gestão Comercial/Cyraren, Lda"
+            Else
+                .TaxAccountingBasis = "Contabilidade"
+                .ProductID = "Contabilidade/Cyraren, Lda"
+            End If
+            With Me.BarraV
+                .Value += 1
+            End With
+
+            .CompanyName = dados.Empresa
+            ' CompanyID is built as "<CSCity>/<CSNumero>".
+            .CompanyID = dados.CSCity & "/" & dados.CSNumero
+            .TaxRegistrationNumber = dados.NIF
+            With .CompanyAddress
+                .Country = dados.Pais
+                .City = dados.Cidade
+                .AddressDetail = dados.Morada
+                .PostalCode = dados.CPostal
+
+
+            End With
+
+            With Me.BarraV
+                .Value += 1
+            End With
+            ' The fiscal year comes from the start date. For accounting that date is January 1 of
+            ' AnoCTB and the user cannot change it.
+            .FiscalYear = CStr(Year(Me.DataInicial.Value))
+            .StartDate = Me.DataInicial.Value
+            .EndDate = Me.DataFinal.Value
+            .CurrencyCode = "EUR"
+            .DateCreated = Now
+        End With
+
+        If TypeFile = TipoDeFicheiroSAFT.Facturacao Then
+            'Tabelas
+
+            With Me.BarraP
+                .Value += 1
+            End With
+            With Me.BarraV
+                ' Restarts the secondary bar for the tax table. The five increments below reach
+                ' exactly this Maximum of 5.
+                .Value = 0
+                .Maximum = 5
+                .Visible = True
+            End With
+
+            'preencher tabela
+            With Masters
+                ' ReDim Preserve on an unset array creates a one-element array here.
+                ReDim Preserve .TaxType(0)
+                .TaxType(0) = New MasterFilesTaxTableTaxType
+            End With
+            With Masters.TaxType(0)
+                .Description = "IVACON"
+                ' Five slots, indexes 0 to 4.
+                ReDim Preserve .TaxCodeDetails(4)
+
+                With Me.BarraV
+                    .Value += 1
+                End With
+                .TaxCodeDetails(0) = New MasterFilesTaxTableTaxTypeTaxCodeDetails
+                With .TaxCodeDetails(0)
+                    .TaxCode = "1"
+                    .Description = "Intermedia"
+                    .TaxPercentage = 12
+                    ' XmlSerializer writes TaxPercentage only when this matching Specified flag is
+                    ' True.
+                    .TaxPercentageSpecified = True
+
+                End With
+                With Me.BarraV
+                    .Value += 1
+                End With
+                .TaxCodeDetails(1) = New MasterFilesTaxTableTaxTypeTaxCodeDetails
+                With .TaxCodeDetails(1)
+                    .TaxCode = "2"
+                    .Description = "Normal"
+                    .TaxPercentage = 21
+                    .TaxPercentageSpecified = True
+
+                End With
+
+                With Me.BarraV
+                    .Value += 1
+                End With
+
+                .TaxCodeDetails(2) = New MasterFilesTaxTableTaxTypeTaxCodeDetails
+                With .TaxCodeDetails(2)
+                    .TaxCode = "3"
+                    .Description = "Reduzida"
+                    .TaxPercentage = 5
+                    .TaxPercentageSpecified = True
+
+                End With
+
+                With Me.BarraV
+                    .Value += 1
+                End With
+                .TaxCodeDetails(3) = New MasterFilesTaxTableTaxTypeTaxCodeDetails
+                With .TaxCodeDetails(3)
+                    .TaxCode = "4"
+                    .Description = "Isenta"
+                    .TaxPercentage = 0
+                    .TaxPercentageSpecified = True
+
+                End With
+
+
+                With Me.BarraV
+                    .Value += 1
+                End With
+                .TaxCodeDetails(4) = New MasterFilesTaxTableTaxTypeTaxCodeDetails
+                With .TaxCodeDetails(4)
+                    .TaxCode = "5"
+                    .Description = "Outras"
+                    ' With the flag False, this entry is written without a TaxPercentage element.
+                    .TaxPercentageSpecified = False
+                End With
+
+            End With
+            ReDim doc.MasterFiles(0)
+            doc.MasterFiles(0) = Masters
+
+
+            'produtos
+            With Me.BarraP
+                .Value += 1
+            End With
+
+            If (Not PreencherProdutos(doc.MasterFiles)) Then GoTo Erro
+
+            'Clientes
+            With Me.BarraP
+                .Value += 1
+            End With
+            If (Not PreencherClientes(doc.MasterFiles)) Then GoTo Erro
+
+
+            'Movimentos
+
+            With Me.BarraP
+                .Value += 1
+            End With
+            If (Not PreencherDocumentos(doc.MasterFiles, doc.SourceDocuments)) Then GoTo Erro
+
+        Else 'Contabilidade
+            With Me.BarraP
+                .Value += 1
+            End With
+            If (Not PreencherPlanoContas(doc.MasterFiles)) Then GoTo Erro
+
+
+            'Movimentos
+            With Me.BarraP
+                .Value += 1
+            End With
+            If (Not PreencherMovimentos(doc.MasterFiles, doc.GeneralLedgerEntries)) Then GoTo Erro
+
+            'Fornecedores e Clientes
+            With Me.BarraP
+                .Value += 1
+            End With
+            If (Not PreencherCTB_Cli_For(doc.MasterFiles)) Then GoTo Erro
+
+        End If
+
+Fim:
+
+        ' Forces the secondary bar to full whichever branch ran. The accounting branch never moves
+        ' it past 3.
+        Me.BarraV.Value = Me.BarraV.Maximum
+        'FIM
+        With Me.BarraP
+            .Value += 1
+        End With
+
+        ' When errors were counted, no file is written and execution falls through to Erro, so the
+        ' function returns False.
+        If (Me.TotalErros > 0) Then
+            MsgBox("Verificar os erros internos da contabilidade.", MsgBoxStyle.Critical)
+        Else
+            If (WriteXML(Me.NomeFile.Text, doc)) Then
+                MsgBox("Ficheiro SAF-T Gerado com sucesso.")
+                Return True
+            Else
+                Return False
+            End If
+
+        End If
+Erro:
+        Me.BarraV.Visible = False
+        Me.BarraP.Visible = False
+
+        Return False
+
+    End Function
+
+    Private Sub Tm_Load_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tm_Load.Tick
+        Iniciar()
+    End Sub
+
+
 End Class
