@@ -39,7 +39,7 @@ Partial Public Class frmSAFT
         m_ver = Nothing
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmSAFT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' These buttons stay disabled until Iniciar has finished.
         btn_Close.Enabled = False
         btn_File.Enabled = False
@@ -328,7 +328,7 @@ Partial Public Class frmSAFT
         Return Res
     End Function
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_File.Click
+    Private Sub btn_File_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_File.Click
         With oSaveFile
             ' The suggested file name is built from the company NIF.
             .FileName = "SAF-T_" & dados.NIF & ".xml"
@@ -351,14 +351,14 @@ Partial Public Class frmSAFT
 
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Saft.Click
+    Private Sub btn_Saft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Saft.Click
         If GerarFicheiroXML() Then
             btn_analizar.Enabled = True
             btn_validar.Enabled = True
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Close.Click
+    Private Sub btn_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Close.Click
         ' Close raises the form's closing events first. End then stops the whole application at
         ' once, including any caller that opened this form.
         Me.Close()
