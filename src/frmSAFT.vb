@@ -69,11 +69,11 @@ Partial Public Class frmSAFT
         With dados
             If .ReadFile Then
                 lblEmpresa.Text = .Empresa
-                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .Morada
-                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .Cidade
-                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .CPostal
-                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & .Pais
-                lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "NIPC:" & .NIF
+                lblEmpresa.Text = lblEmpresa.Text & vbCrLf & .Morada
+                lblEmpresa.Text = lblEmpresa.Text & vbCrLf & .Cidade
+                lblEmpresa.Text = lblEmpresa.Text & vbCrLf & .CPostal
+                lblEmpresa.Text = lblEmpresa.Text & vbCrLf & .Pais
+                lblEmpresa.Text = lblEmpresa.Text & vbCrLf & "NIPC:" & .NIF
                 Try
                     Dim coluna As ColumnHeader
                     ' m_Conn is left open because LoadDocumentosCTB and LoadDocumentosFact create
@@ -102,7 +102,7 @@ Partial Public Class frmSAFT
 
                         ' TypeFile was fixed in the constructor: only "CTB" selects accounting.
                         If TypeFile = TipoDeFicheiroSAFT.Contabilidade Then
-                            lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "ANO:" & dados.AnoCTB
+                            lblEmpresa.Text = lblEmpresa.Text & vbCrLf & "ANO:" & dados.AnoCTB
                             DataInicial.Value = DateSerial(dados.AnoCTB, 1, 1)
                             LoadDocumentosCTB()
                         Else
@@ -160,8 +160,6 @@ Partial Public Class frmSAFT
         Dim nome As String = ""
         Dim tipoSaft As String = ""
 
-        Dim sAfixos() As String = New String(1) {}
-
 
         ' Only document types with DestTipoDoc = 1, TipoCCDoc > 0 and SAFTTipoDoc from 1 to 8 are
         ' listed. The CASE turns the code into the label shown in the SAFT column.
@@ -214,7 +212,7 @@ Partial Public Class frmSAFT
             myReader.Close()
 
         Catch ex As Exception
-            lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "ERRO: " & ex.Message
+            lblEmpresa.Text = lblEmpresa.Text & vbCrLf & "ERRO: " & ex.Message
         End Try
 
 
@@ -233,8 +231,6 @@ Partial Public Class frmSAFT
         Dim cod As String = ""
         Dim nome As String = ""
         Dim tipoSaft As String = ""
-
-        Dim sAfixos() As String = New String(1) {}
 
 
         ' Every document type is listed here. The SAFT column is blank unless SaftTipoDoc is 1 or
@@ -278,7 +274,7 @@ Partial Public Class frmSAFT
             myReader.Close()
 
         Catch ex As Exception
-            lblEmpresa.Text = lblEmpresa.Text & Chr(13) & Chr(10) & "ERRO: " & ex.Message
+            lblEmpresa.Text = lblEmpresa.Text & vbCrLf & "ERRO: " & ex.Message
         End Try
 
 
@@ -392,7 +388,7 @@ Partial Public Class frmSAFT
             ' documents, and the final step at Fim. Accounting makes 5 of its 7 steps. ProgressBar
             ' throws if Value goes past Maximum, so keep this in step with the .Value += 1 calls
             ' below.
-            .Maximum = IIf(TypeFile = TipoDeFicheiroSAFT.Facturacao, CInt(5), CInt(6)) + 1
+            .Maximum = IIf(TypeFile = TipoDeFicheiroSAFT.Facturacao, 5, 6) + 1
             .Visible = True
 
         End With
