@@ -15,7 +15,7 @@ Partial Public Class frmSAFT
              & " AND TipoEntidadeCC = 1 AND SAFTTipoDoc IN ( 1,2,3,4,5,6,7,8) "
         ' The LEFT JOIN gives NULL for headers with no lines, and ISNULL to -1 then drops them, so
         ' only types with at least one current-account line are listed.
-        Dim SQL1 As String = "SELECT DISTINCT IdTipoDocCC as IdTipoDoc, T.TipoDoc, " _
+        Dim SQLTiposCC As String = "SELECT DISTINCT IdTipoDocCC as IdTipoDoc, T.TipoDoc, " _
              & " T.TipoCCDoc, T.SAFTTipoDoc AS SAFT " _
              & " FROM CCORRENTE AS R INNER JOIN TipoDocumento AS T ON R.IdTipoDocCC = T.IdTipoDoc " _
              & " LEFT JOIN LINHACCORRENTE AS L ON R.IDCC = L.IDCC" _
@@ -23,23 +23,20 @@ Partial Public Class frmSAFT
              & " AND TipoEntidadeCC = 1 AND SAFTTipoDoc IN ( 1,2,3,4,6,7) "
         Dim SQL As String = ""
         Dim Cmd As SqlCommand
-        Dim Parametro As SqlConnectionStringBuilder
+        Dim conStrBuilder As SqlConnectionStringBuilder
 
         Dim DataDocumento As DateTime
 
         Dim Creditos As Boolean
         Dim IdTipoDoc As Integer
         Dim IdDocumento As Integer
-        Dim IdTipoLista As Long
-        Dim Constante As AuditFileSalesInvoicesInvoice = Nothing
+        Dim Fatura As AuditFileSalesInvoicesInvoice = Nothing
         Dim Situacao As Integer
         Dim LocalCarga As String
         Dim NIFDestino As String
         Dim NIFEmitente As String
-        Dim Mercadoria As Boolean
+        Dim LinhasPreenchidas As Boolean
         Dim SAFTTipoDoc As Integer
-        Dim Resultado As New AuditFileSalesInvoices
-        Dim ComandoX As ComandoSQL
         Dim NumDocs As Integer
         Dim NumDocsCC As Integer
         Dim TotDebito As Decimal
@@ -50,19 +47,18 @@ Partial Public Class frmSAFT
         Dim TotalDocumento As Decimal
         Dim TotalMercadoria As Decimal
         Dim TotalIvas As Decimal
-        Dim Header As Integer
+        Dim TipoCCDoc As Integer
         Dim Lista As List(Of Integer)
         Dim ListaCC As List(Of Integer)
-        Dim Tirado As Boolean
+        Dim TotalConfere As Boolean
 
         ' Stays True only if no check, open document or exception sets a failure.
         PreencherDocumentos = True
 
-        Parametro = New SqlConnectionStringBuilder(m_Connect)
+        conStrBuilder = New SqlConnectionStringBuilder(m_Connect)
         ' The connection string's timeout is reused for every command below.
-        Dim TempoLimite As Integer = CInt("" & Parametro("Connect Timeout"))
+        Dim TempoLimite As Integer = CInt("" & conStrBuilder("Connect Timeout"))
 
-        ComandoX = New ComandoSQL(m_Conn, TempoLimite)
         NumDocs = 0
         NumDocsCC = 0
         TotDebito = 0
@@ -71,7 +67,7 @@ Partial Public Class frmSAFT
         IdDocumento = 0
         Situacao = 0
         IdTipoDoc = 0
-        Header = 0
+        TipoCCDoc = 0
         SAFTTipoDoc = 0
 
         ' Every invoice from both passes goes into the single element Docs(0).
@@ -90,8 +86,7 @@ Partial Public Class frmSAFT
         Lista = New List(Of Integer)
         ListaCC = New List(Of Integer)
 
-        IdTipoLista = 0
-        Tirado = False
+        TotalConfere = False
 
         Dim Dr As SqlDataReader = Nothing
         Cmd = m_Conn.CreateCommand
@@ -104,8 +99,7 @@ Partial Public Class frmSAFT
             Dr = Cmd.ExecuteReader()
 
             While Dr.Read()
-                IdTipoLista = CInt("" & Dr.GetValue(Dr.GetOrdinal("IdTipoDoc")))
-                Lista.Add(CInt(IdTipoLista))
+                Lista.Add(CInt("" & Dr.GetValue(Dr.GetOrdinal("IdTipoDoc"))))
             End While
             Dr.Close()
 
@@ -118,9 +112,9 @@ Partial Public Class frmSAFT
             End With
 
             NumDocs = 0
-            For Disco As Integer = 0 To Lista.Count - 1
+            For I As Integer = 0 To Lista.Count - 1
 
-                AddInfo("Passar (FT) TipoDocID = " & Lista(Disco).ToString)
+                AddInfo("Passar (FT) TipoDocID = " & Lista(I).ToString)
 
                 SQL = "SELECT TipoDoc, TipoCCDoc, SAFT, Serie, " _
                           & " IdDocumento, D.IdEntidade, TxtNumDocumento, NumDocumento as Numero, " _
@@ -136,7 +130,7 @@ Partial Public Class frmSAFT
                           & " NomeCliente, MoradaCliente, LocalidadeCliente, CPostalCliente, " _
                           & " REPLACE(NContribuinteCliente,' ','') AS NIFD, REPLACE(NCTREntidade,' ','') As NIFE " _
                           & " FROM ( SELECT  IdTipoDoc, TipoDoc, CodTipoDoc AS Serie, " _
-                          & " TipoCCDoc, SAFTTipoDoc AS SAFT FROM TipoDocumento WHERE IdTipoDoc = " & Lista(Disco).ToString & " ) AS T " _
+                          & " TipoCCDoc, SAFTTipoDoc AS SAFT FROM TipoDocumento WHERE IdTipoDoc = " & Lista(I).ToString & " ) AS T " _
                           & " INNER JOIN Documento AS D ON T.IdTipoDoc = D.IdTipoDoc " _
                           & " INNER JOIN Cliente AS E ON D.IdEntidade = E.IdEntidade " _
                           & " LEFT JOIN Paises AS P ON CAST(E.PaisEntidade AS INTEGER) = P.IdPais " _
@@ -151,15 +145,15 @@ Partial Public Class frmSAFT
                 BarraV.Value += 1
                 While Dr.Read
                     NumDocs += 1
-                    Constante = New AuditFileSalesInvoicesInvoice
-                    With Constante
+                    Fatura = New AuditFileSalesInvoicesInvoice
+                    With Fatura
                         IdDocumento = CInt("" & Dr.GetValue(Dr.GetOrdinal("IdDocumento")))
 
                         IdTipoDoc = CInt("" & Dr.GetValue(Dr.GetOrdinal("TipoDoc")))
-                        Header = CInt("" & Dr.GetValue(Dr.GetOrdinal("TipoCCDoc")))
+                        TipoCCDoc = CInt("" & Dr.GetValue(Dr.GetOrdinal("TipoCCDoc")))
                         ' TipoCCDoc 1 or 3 marks a credit document; this picks the credit or debit
                         ' total and is passed to the line builders.
-                        Creditos = (Header = 1) Or (Header = 3)
+                        Creditos = (TipoCCDoc = 1) Or (TipoCCDoc = 3)
 
                         SAFTTipoDoc = CInt("" & Dr.GetValue(Dr.GetOrdinal("SAFT")))
                         ' NIFD is the tax number stored on the document and NIFE the one on the
@@ -168,7 +162,7 @@ Partial Public Class frmSAFT
                         NIFEmitente = "" & Dr.GetValue(Dr.GetOrdinal("NIFD"))
                         NIFDestino = "" & Dr.GetValue(Dr.GetOrdinal("NIFE"))
 
-                        ClienteID = CInt(CStr("" & Dr.GetValue(Dr.GetOrdinal("IdEntidade"))))
+                        ClienteID = CInt("" & Dr.GetValue(Dr.GetOrdinal("IdEntidade")))
 
                         ' A different tax number on the document than on the customer record makes
                         ' a one-off customer keyed by entity and document, e.g. entity 12 with
@@ -198,14 +192,14 @@ Partial Public Class frmSAFT
 
                         ' A type whose setup fails the check aborts the whole export, leaving Docs
                         ' partly filled.
-                        If Not ValidoCFGDocSAFT(IdTipoDoc, Header, SAFTTipoDoc) Then
+                        If Not ValidoCFGDocSAFT(IdTipoDoc, TipoCCDoc, SAFTTipoDoc) Then
                             Return False
                         End If
                         .InvoiceType = GetDescritivoDocSAFT(SAFTTipoDoc)
                         ' The invoice number is the type description, a space, the series, a slash
                         ' and the number, e.g. series A number 15 gives "<type> A/15".
-                        .InvoiceNo = .InvoiceType & " " & CStr("" & Dr.GetValue(Dr.GetOrdinal("Serie"))) _
-                            & "/" & CStr("" & Dr.GetValue(Dr.GetOrdinal("Numero")))
+                        .InvoiceNo = .InvoiceType & " " & Dr.GetValue(Dr.GetOrdinal("Serie")) _
+                            & "/" & Dr.GetValue(Dr.GetOrdinal("Numero"))
 
                         .InvoiceDate = "" & Dr.GetValue(Dr.GetOrdinal("DataEmissao"))
                         ' The SQL falls back to the issue date when DataDisp1Documento is blank;
@@ -245,14 +239,14 @@ Partial Public Class frmSAFT
                         TotalDocumento = CDec("" & Dr.GetValue(Dr.GetOrdinal("TotDoc")))
 
                         TotalMercadoria = TotalDocumento - TotalIvas
-                        Mercadoria = PreencherLinhas(.Line, IdDocumento, Creditos, DataDocumento, TotalMercadoria, Tirado)
+                        LinhasPreenchidas = PreencherLinhas(.Line, IdDocumento, Creditos, DataDocumento, TotalMercadoria, TotalConfere)
 
-                        If Not Mercadoria Then
+                        If Not LinhasPreenchidas Then
                             Return False
                         End If
 
-                        ' A False Tirado only logs an error block; the document is still exported.
-                        If Not Tirado Then
+                        ' A False TotalConfere only logs an error block; the document is still exported.
+                        If Not TotalConfere Then
                             AddInfo("<ERRO>")
                             AddInfo("    Documento  :" & .InvoiceNo)
                             AddInfo("    Mercadoria :" & (TotalDocumento - TotalIvas).ToString("#,##0.000") & "<>" & TotalMercadoria.ToString("#,##0.000"))
@@ -298,23 +292,22 @@ Partial Public Class frmSAFT
                         ReDim Preserve Docum(Docs(0).Invoice.Length)
                         Docs(0).Invoice = Docum
                     End If
-                    Docs(0).Invoice(Docs(0).Invoice.Length - 1) = Constante
+                    Docs(0).Invoice(Docs(0).Invoice.Length - 1) = Fatura
 
                 End While
 
                 Dr.Close()
-            Next Disco
+            Next I
 
-            ' Second pass: current-account documents, by the types listed from SQL1.
-            SQL = SQL1
+            ' Second pass: current-account documents, by the types listed from SQLTiposCC.
+            SQL = SQLTiposCC
             Cmd.CommandText = SQL
             Cmd.CommandTimeout = TempoLimite
             Cmd.CommandType = CommandType.Text
             Dr = Cmd.ExecuteReader()
 
             While Dr.Read()
-                IdTipoLista = CInt("" & Dr.GetValue(Dr.GetOrdinal("IdTipoDoc")))
-                ListaCC.Add(CInt(IdTipoLista))
+                ListaCC.Add(CInt("" & Dr.GetValue(Dr.GetOrdinal("IdTipoDoc"))))
             End While
             Dr.Close()
 
@@ -323,9 +316,9 @@ Partial Public Class frmSAFT
                 .Maximum += ListaCC.Count
             End With
             NumDocsCC = 0
-            For Disco As Integer = 0 To ListaCC.Count - 1
+            For I As Integer = 0 To ListaCC.Count - 1
 
-                AddInfo("Passar (CC) TipoDocID = " & ListaCC(Disco).ToString)
+                AddInfo("Passar (CC) TipoDocID = " & ListaCC(I).ToString)
 
                 ' TotDoc is the debit amount when TipoLancCC is 1 or 3 and the credit amount
                 ' otherwise; name, address and NIFD come from the current-account row, NIFE from
@@ -340,7 +333,7 @@ Partial Public Class frmSAFT
                          & " D.NomeEntidade, D.MoraEntidade, D.LocaEntidade, D.CPostalEntidade, " _
                          & " REPLACE(D.NCTREntidade,' ','') AS NIFD, REPLACE(E.NCTREntidade,' ','') As NIFE " _
                          & " FROM ( SELECT  IdTipoDoc, TipoDoc, CodTipoDoc As Serie, " _
-                         & " TipoCCDoc, SAFTTipoDoc AS SAFT FROM TipoDocumento WHERE IdTipoDoc = " & ListaCC(Disco).ToString & " ) AS T " _
+                         & " TipoCCDoc, SAFTTipoDoc AS SAFT FROM TipoDocumento WHERE IdTipoDoc = " & ListaCC(I).ToString & " ) AS T " _
                          & " INNER JOIN CCorrente AS D ON T.IdTipoDoc = D.IdTipoDocCC " _
                          & " INNER JOIN Cliente AS E ON D.IdEntidade = E.IdEntidade " _
                          & " LEFT JOIN Paises AS P ON CAST(E.PaisEntidade AS INTEGER) = P.IdPais " _
@@ -354,18 +347,18 @@ Partial Public Class frmSAFT
                 BarraV.Value += 1
                 While Dr.Read
                     NumDocsCC += 1
-                    Constante = New AuditFileSalesInvoicesInvoice
-                    With Constante
+                    Fatura = New AuditFileSalesInvoicesInvoice
+                    With Fatura
                         IdDocumento = CInt("" & Dr.GetValue(Dr.GetOrdinal("IdCC")))
 
                         IdTipoDoc = CInt("" & Dr.GetValue(Dr.GetOrdinal("TipoDoc")))
-                        Header = CInt("" & Dr.GetValue(Dr.GetOrdinal("TipoCCDoc")))
-                        Creditos = (Header = 1) Or (Header = 3)
+                        TipoCCDoc = CInt("" & Dr.GetValue(Dr.GetOrdinal("TipoCCDoc")))
+                        Creditos = (TipoCCDoc = 1) Or (TipoCCDoc = 3)
                         SAFTTipoDoc = CInt("" & Dr.GetValue(Dr.GetOrdinal("SAFT")))
                         NIFEmitente = "" & Dr.GetValue(Dr.GetOrdinal("NIFD"))
                         NIFDestino = "" & Dr.GetValue(Dr.GetOrdinal("NIFE"))
 
-                        ClienteID = CInt(CStr("" & Dr.GetValue(Dr.GetOrdinal("IdEntidade"))))
+                        ClienteID = CInt("" & Dr.GetValue(Dr.GetOrdinal("IdEntidade")))
 
                         If Not NIFEmitente = NIFDestino Then
                             ' Current-account one-off customers use a hyphen, e.g. "12-345", so
@@ -390,12 +383,12 @@ Partial Public Class frmSAFT
                             .CustomerID = ClienteID.ToString
                         End If
 
-                        If Not ValidoCFGDocSAFT(IdTipoDoc, Header, SAFTTipoDoc) Then
+                        If Not ValidoCFGDocSAFT(IdTipoDoc, TipoCCDoc, SAFTTipoDoc) Then
                             Return False
                         End If
                         .InvoiceType = GetDescritivoDocSAFT(SAFTTipoDoc)
-                        .InvoiceNo = .InvoiceType & " " & CStr("" & Dr.GetValue(Dr.GetOrdinal("Serie"))) _
-                            & "/" & CStr("" & Dr.GetValue(Dr.GetOrdinal("Numero")))
+                        .InvoiceNo = .InvoiceType & " " & Dr.GetValue(Dr.GetOrdinal("Serie")) _
+                            & "/" & Dr.GetValue(Dr.GetOrdinal("Numero"))
                         .InvoiceDate = "" & Dr.GetValue(Dr.GetOrdinal("DataEmissao"))
                         ' Current-account rows have no delivery date, so the issue date is used
                         ' for the lines.
@@ -407,8 +400,8 @@ Partial Public Class frmSAFT
                         ' After this call TotalIvas is read as the tax total, and on failure a
                         ' value of -1 means the tax and document values disagree; any other
                         ' failure returns without a message here.
-                        Mercadoria = Me.PreencherLinhasCC(.Line, IdDocumento, Creditos, DataDocumento, TotalDocumento, TotalIvas)
-                        If Not Mercadoria Then
+                        LinhasPreenchidas = Me.PreencherLinhasCC(.Line, IdDocumento, Creditos, DataDocumento, TotalDocumento, TotalIvas)
+                        If Not LinhasPreenchidas Then
                             If TotalIvas = -1 Then
                                 MsgBox("O Documento " & .InvoiceNo & " Tem valores de IVA e documento incoerentes.")
                             End If
@@ -449,13 +442,13 @@ Partial Public Class frmSAFT
                         ReDim Preserve Docum(Docs(0).Invoice.Length)
                         Docs(0).Invoice = Docum
                     End If
-                    Docs(0).Invoice(Docs(0).Invoice.Length - 1) = Constante
+                    Docs(0).Invoice(Docs(0).Invoice.Length - 1) = Fatura
 
                 End While
 
                 Dr.Close()
 
-            Next Disco
+            Next I
 
             With Docs(0)
                 ' The entry count includes cancelled documents from both passes, while the credit

@@ -40,11 +40,11 @@ Partial Public Class frmSAFT
 
     ''' <summary>
     ''' Fills an invoice's lines from LinhaDocumento. On return TotalMercadoria holds the lines' net
-    ''' sum and Tirado says whether it equals the net total passed in.
+    ''' sum and TotalConfere says whether it equals the net total passed in.
     ''' </summary>
     Private Function PreencherLinhas(ByRef Line() As AuditFileSalesInvoicesInvoiceLine, ByVal IdDocumento As Integer, _
                                      ByVal Creditos As Boolean, ByVal DataDocumento As Date, _
-                                     ByRef TotalMercadoria As Decimal, ByRef Tirado As Boolean) As Boolean
+                                     ByRef TotalMercadoria As Decimal, ByRef TotalConfere As Boolean) As Boolean
         Dim Liquido As Decimal
         Dim Iva As Decimal
         Dim SQL As String = "SELECT ISNULL(L.IdProduto, -1) AS Codigo, ISNULL(DescProduto, 'TEXTO LIVRE') AS Produto, " _
@@ -53,7 +53,7 @@ Partial Public Class frmSAFT
             & " FROM LinhaDocumento AS L LEFT JOIN Produto AS P ON L.IdProduto = P.IdProduto " _
             & " WHERE L.IdDocumento = @Id ORDER BY L.IdLinhaDoc "
         If Not LerLinhas(SQL, IdDocumento, "P:", Line, Creditos, DataDocumento, Liquido, Iva) Then Return False
-        Tirado = (Liquido = TotalMercadoria)
+        TotalConfere = (Liquido = TotalMercadoria)
         TotalMercadoria = Liquido
         Return True
     End Function
@@ -88,7 +88,7 @@ Partial Public Class frmSAFT
     Private Function LerLinhas(ByVal SQL As String, ByVal Id As Integer, ByVal Prefixo As String, _
                                ByRef Line() As AuditFileSalesInvoicesInvoiceLine, ByVal Creditos As Boolean, _
                                ByVal DataDocumento As Date, ByRef Liquido As Decimal, ByRef Iva As Decimal) As Boolean
-        Dim tmp As New SqlClient.SqlConnectionStringBuilder(m_Connect)
+        Dim conStrBuilder As New SqlClient.SqlConnectionStringBuilder(m_Connect)
         Dim Ligacao As New SqlClient.SqlConnection(m_Connect)
         Dim Cmd As SqlClient.SqlCommand = Ligacao.CreateCommand()
         Dim Linhas As New List(Of AuditFileSalesInvoicesInvoiceLine)
@@ -99,7 +99,7 @@ Partial Public Class frmSAFT
         Iva = 0
         Try
             Cmd.CommandText = SQL
-            Cmd.CommandTimeout = CInt("" & tmp("Connect Timeout"))
+            Cmd.CommandTimeout = CInt("" & conStrBuilder("Connect Timeout"))
             Cmd.Parameters.AddWithValue("@Id", Id)
             Ligacao.Open()
             Using reader As SqlClient.SqlDataReader = Cmd.ExecuteReader()
