@@ -5,8 +5,8 @@ Partial Public Class frmSAFT
     ''' opening balances. The closing balances start from them; PreencherMovimentos moves them.
     ''' </summary>
     Private Function PreencherPlanoContas(ByRef Item() As Object) As Boolean
-        Dim tmp As New SqlClient.SqlConnectionStringBuilder(m_Connect)
-        Dim TimeOut As Integer = CInt("" & tmp("Connect Timeout"))
+        Dim conStrBuilder As New SqlClient.SqlConnectionStringBuilder(m_Connect)
+        Dim TimeOut As Integer = CInt("" & conStrBuilder("Connect Timeout"))
         Dim Cmd As New ComandoSQL(m_Conn, TimeOut)
         Dim Cmd2 As SqlClient.SqlCommand = m_Conn.CreateCommand()
         Dim reader As SqlClient.SqlDataReader
@@ -61,7 +61,7 @@ Partial Public Class frmSAFT
     ''' Info box and counted in TotalErros.
     ''' </summary>
     Private Function PreencherMovimentos(ByRef Item() As Object, ByRef Movimentos As AuditFileGeneralLedgerEntries) As Boolean
-        Dim tmp As New SqlClient.SqlConnectionStringBuilder(m_Connect)
+        Dim conStrBuilder As New SqlClient.SqlConnectionStringBuilder(m_Connect)
         Dim Cmd As SqlClient.SqlCommand = m_Conn.CreateCommand()
         Dim reader As SqlClient.SqlDataReader
         Dim Contas As New Dictionary(Of String, GeneralLedger)
@@ -87,7 +87,7 @@ Partial Public Class frmSAFT
         Movimentos = New AuditFileGeneralLedgerEntries
         AddInfo("Passar Movimentos...")
         Try
-            Cmd.CommandTimeout = CInt("" & tmp("Connect Timeout"))
+            Cmd.CommandTimeout = CInt("" & conStrBuilder("Connect Timeout"))
             Cmd.CommandText = "SELECT CodDiario, DescDiario FROM Diario ORDER BY CodDiario "
             reader = Cmd.ExecuteReader()
             Do While reader.Read()
@@ -212,8 +212,8 @@ Partial Public Class frmSAFT
     ''' and a Supplier for each that a suppliers' document (SaftTipoDoc 2) names.
     ''' </summary>
     Private Function PreencherCTB_Cli_For(ByRef Item() As Object) As Boolean
-        Dim tmp As New SqlClient.SqlConnectionStringBuilder(m_Connect)
-        Dim TimeOut As Integer = CInt("" & tmp("Connect Timeout"))
+        Dim conStrBuilder As New SqlClient.SqlConnectionStringBuilder(m_Connect)
+        Dim TimeOut As Integer = CInt("" & conStrBuilder("Connect Timeout"))
         Dim Cmd As New ComandoSQL(m_Conn, TimeOut)
         Dim Cmd2 As SqlClient.SqlCommand = m_Conn.CreateCommand()
         Dim reader As SqlClient.SqlDataReader

@@ -11,8 +11,6 @@ Partial Public Class frmSAFT
         ' Starts as success; every failure path below sets False or returns False.
         PreencherDocumentosX_off = True
 
-        Dim Parcial As Customer
-        Dim cntDoc As Integer
 
         Dim Comando As SqlCommand
 
@@ -33,39 +31,34 @@ Partial Public Class frmSAFT
                    " AND TipoEntidadeCC = 1 AND SAFTTipoDoc IN ( 1,2,3,4,6,7) "
 
 
-        Dim Cmd, DocDeta As String
-        Dim lastDataInicial As Date
+        Dim SQL As String
 
 
         ' Marca Lidos nas collections. Faz contagem de canceladas, debitos e creditos, lidos e totais
         Dim CntDocFa As Integer
         Dim CntDocCC As Integer
 
-        Dim TotalFinalCC As Decimal
+        Dim TotalDebit As Decimal
         Dim TotalCredit As Decimal
         Dim SituacaoDoc As Integer
 
-        Dim Docs2(-1) As AuditFileSalesInvoices
         Dim Fatura As AuditFileSalesInvoicesInvoice
         Dim Reader As SqlDataReader
         Dim TipoDoc, TipoCCDoc As Integer
 
         Dim NCC As Boolean
-        Dim I As Integer
         Dim SAFTDoc As Integer
-        Dim Mensagem As String
 
-        Dim Docs3 As New AuditFileSalesInvoices
         Fatura = Nothing
 
-        Cmd = ""
+        SQL = ""
 
 
-        Dim cb As SqlConnectionStringBuilder = New SqlConnectionStringBuilder(m_Connect)
+        Dim conStrBuilder As SqlConnectionStringBuilder = New SqlConnectionStringBuilder(m_Connect)
 
         ' The connection string's Connect Timeout is reused as the timeout for every command in
         ' this export.
-        Dim TimeOut As Integer = "" & cb("Connect Timeout")
+        Dim TimeOut As Integer = "" & conStrBuilder("Connect Timeout")
 
         Dim Cmm As ComandoSQL = New ComandoSQL(m_Conn, TimeOut)
 
@@ -73,7 +66,7 @@ Partial Public Class frmSAFT
         CntDocFa = 0
         CntDocCC = 0
         TotalCredit = 0
-        TotalFinalCC = 0
+        TotalDebit = 0
         SituacaoDoc = 0
         SAFTDoc = 0
         TipoCCDoc = 0
@@ -85,22 +78,19 @@ Partial Public Class frmSAFT
         Dim IdCliente As Integer = 0
         Dim IdDocumento As Integer
         Dim TotalDoc As Decimal = 0
-        Dim TotalSAFT As Decimal = 0
-        Dim TotalCC As Decimal = 0
         Dim TotIVA As Decimal = 0
         Dim DataDoc As Date
-        Dim MovePais As List(Of Integer) = Nothing
 
 
         ' Marcar Fatura Passadas para lidos
-        Cmd = "UPDATE Documento SET Registo = Registo " &
+        SQL = "UPDATE Documento SET Registo = Registo " &
                 "FROM ( " & SQLBase & " ) AS T " &
                 " INNER JOIN Documento AS D ON T.IdTipoDoc = D.IdTipoDoc " &
                 " WHERE DataEmiDocumento >= '" & DataInicial.Value.ToString("yyyy-MM-dd") & "' AND DataEmiDocumento <= '" & DataFinal.Value.ToString("yyyy-MM-dd") & "'"
 
         ' The UPDATE assigns Registo to itself, so it changes no data; the number Execute returns
         ' is used below as the expected total of invoices for the progress bar.
-        CntDocFa = Cmm.Execute(Cmd)
+        CntDocFa = Cmm.Execute(SQL)
 
         If Cmm.Falhou Then
             MsgBox("FALHA AO GERAR TABELA DE DOCUMENTOS/FACT:" & Cmm.Mensagem)
@@ -109,14 +99,14 @@ Partial Public Class frmSAFT
         End If
 
         ' Marcar Doc CC passadas para lidos
-        Cmd = "UPDATE CCorrente SET Registo = Registo " &
+        SQL = "UPDATE CCorrente SET Registo = Registo " &
                 "FROM ( " & SQLBaseCCorrente & " ) AS T " &
                 " INNER JOIN CCOrrente AS D ON T.IdTipoDoc = D.IdTipoDocCC " &
                 " WHERE DatEmiDocCC >= '" & DataInicial.Value.ToString("yyyy-MM-dd") & "' AND DatEmiDocCC <= '" & DataFinal.Value.ToString("yyyy-MM-dd") & "'"
 
         ' Same self-assignment on CCorrente, limited to the document types in SQLBaseCCorrente, to
         ' count account documents for the progress bar.
-        CntDocCC = Cmm.Execute(Cmd)
+        CntDocCC = Cmm.Execute(SQL)
 
         If Cmm.Falhou Then
             MsgBox("FALHA AO GERAR TABELA DE DOCUMENTOS/CC:" & Cmm.Mensagem)
@@ -140,7 +130,7 @@ Partial Public Class frmSAFT
 
             ' DataEntrega falls back to the emission date when the availability date is blank;
             ' Country defaults to PORTUGAL when the account's country has no match in Paises.
-            Cmd = "SELECT TipoDoc, TipoCCDoc, SAFT, " &
+            SQL = "SELECT TipoDoc, TipoCCDoc, SAFT, " &
                         " IdDocumento, D.IdEntidade, TxtNumDocumento, " &
                         " ISNULL(NomePais,'PORTUGAL') AS Country, " &
                         " TotDoc, TotIva, TotDoc - TotIva AS TotNET, " &
@@ -161,7 +151,7 @@ Partial Public Class frmSAFT
                             "' AND DataEmiDocumento <= '" & DataFinal.Value.ToString("yyyy-MM-dd") & "'"
 
             With Comando
-                .CommandText = Cmd
+                .CommandText = SQL
                 .CommandTimeout = TimeOut
                 .CommandType = CommandType.Text
                 Reader = .ExecuteReader
@@ -190,7 +180,7 @@ Partial Public Class frmSAFT
                     'Numero de identificação da factura segundo modelo X 
                     'Ver de facturas concent
                     ' manter conjunto de factre em memoria para a puder juntar.
-                    IdDocumento = CStr("" & Reader.GetValue(Reader.GetOrdinal("IdDocumento")))
+                    IdDocumento = "" & Reader.GetValue(Reader.GetOrdinal("IdDocumento"))
                     TipoDoc = "" & Reader.GetValue(Reader.GetOrdinal("TipoDoc"))
                     TipoCCDoc = "" & Reader.GetValue(Reader.GetOrdinal("TipoCCDoc"))
                     ' NCC selects the debit side both for line filling and for the section totals
@@ -201,7 +191,7 @@ Partial Public Class frmSAFT
 
                     NIF = "" & Reader.GetValue(Reader.GetOrdinal("NIFD"))
                     NIFEF = "" & Reader.GetValue(Reader.GetOrdinal("NIFE"))
-                    IdCliente = CStr("" & Reader.GetValue(Reader.GetOrdinal("IdEntidade")))
+                    IdCliente = "" & Reader.GetValue(Reader.GetOrdinal("IdEntidade"))
 
                     ' A tax number on the document that differs from the account's one gets a
                     ' separate customer entry, keyed as account id and document tax number, e.g.
@@ -297,7 +287,7 @@ Partial Public Class frmSAFT
                     ' Types 1 and 3 add to TotalDebit, everything else to TotalCredit; the account
                     ' document loop below follows the same rule.
                     If NCC Then
-                        TotalFinalCC = TotalFinalCC + CDec("" & Reader.GetValue(Reader.GetOrdinal("TotDoc")))
+                        TotalDebit = TotalDebit + CDec("" & Reader.GetValue(Reader.GetOrdinal("TotDoc")))
                     Else
                         TotalCredit = TotalCredit + CDec("" & Reader.GetValue(Reader.GetOrdinal("TotDoc")))
                     End If
@@ -334,7 +324,7 @@ Partial Public Class frmSAFT
             Reader.Close()
 
             'CREDITOS EF SISTEMA
-            Cmd = "SELECT TipoDoc, TipoCCDoc, SAFT, " & _
+            SQL = "SELECT TipoDoc, TipoCCDoc, SAFT, " & _
                         " IdCC, D.IdEntidade, TxtNumDocCC, " & _
                         " ISNULL(NomePais,'PORTUGAL') AS Country, " & _
                         " CASE WHEN TipoLancCC IN ( 1, 3) THEN ValorDebCC ELSE ValorCreCC END AS TotDoc, " & _
@@ -352,7 +342,7 @@ Partial Public Class frmSAFT
 
 
             With Comando
-                .CommandText = Cmd
+                .CommandText = SQL
                 .CommandTimeout = TimeOut
                 .CommandType = CommandType.Text
                 Reader = .ExecuteReader
@@ -372,7 +362,7 @@ Partial Public Class frmSAFT
 
                 With Fatura
                     ' manter conjunto de factre em memoria para a puder juntar.
-                    IdDocumento = CStr("" & Reader.GetValue(Reader.GetOrdinal("IdCC")))
+                    IdDocumento = "" & Reader.GetValue(Reader.GetOrdinal("IdCC"))
                     TipoDoc = "" & Reader.GetValue(Reader.GetOrdinal("TipoDoc"))
                     TipoCCDoc = "" & Reader.GetValue(Reader.GetOrdinal("TipoCCDoc"))
                     NCC = (TipoCCDoc = 1 Or TipoCCDoc = 3)
@@ -381,7 +371,7 @@ Partial Public Class frmSAFT
 
                     NIF = "" & Reader.GetValue(Reader.GetOrdinal("NIFD"))
                     NIFEF = "" & Reader.GetValue(Reader.GetOrdinal("NIFE"))
-                    IdCliente = CStr("" & Reader.GetValue(Reader.GetOrdinal("IdEntidade")))
+                    IdCliente = "" & Reader.GetValue(Reader.GetOrdinal("IdEntidade"))
 
                     If NIF <> NIFEF Then
 
@@ -455,7 +445,7 @@ Partial Public Class frmSAFT
 
 
                     If NCC Then
-                        TotalFinalCC = TotalFinalCC + TotalCCDoc
+                        TotalDebit = TotalDebit + TotalCCDoc
                     Else
                         TotalCredit = TotalCredit + TotalCCDoc
                     End If
@@ -498,7 +488,7 @@ Partial Public Class frmSAFT
             With Docs(0)
                 .NumberOfEntries = CntDocFa + CntDocCC
                 .TotalCredit = TotalCredit
-                .TotalDebit = TotalFinalCC
+                .TotalDebit = TotalDebit
             End With
 
 

@@ -5,11 +5,11 @@ Partial Public Class frmSAFT
 
     Private Function PreencherProdutos(ByRef Item() As Object) As Boolean
         Dim SQL As String
-        Dim tmp As New SqlClient.SqlConnectionStringBuilder(m_Connect)
+        Dim conStrBuilder As New SqlClient.SqlConnectionStringBuilder(m_Connect)
         Dim TimeOut As Integer
         ' Reuses the connection string's Connect Timeout as the command timeout. If the string
         ' omits it, the builder returns its default of 15 seconds.
-        TimeOut = CInt("" & tmp("Connect Timeout"))
+        TimeOut = CInt("" & conStrBuilder("Connect Timeout"))
         Dim Cmd As ComandoSQL
         Cmd = New ComandoSQL(m_Conn, TimeOut)
         Dim Registo1 As Integer
@@ -161,9 +161,9 @@ Partial Public Class frmSAFT
 
     Private Function PreencherClientes(ByRef Item() As Object) As Boolean
         Dim SQL As String
-        Dim tmp As New SqlClient.SqlConnectionStringBuilder(m_Connect)
+        Dim conStrBuilder As New SqlClient.SqlConnectionStringBuilder(m_Connect)
         Dim TimeOut As Integer
-        TimeOut = CInt("" & tmp("Connect Timeout"))
+        TimeOut = CInt("" & conStrBuilder("Connect Timeout"))
         Dim Cmd As ComandoSQL
         Cmd = New ComandoSQL(m_Conn, TimeOut)
         Dim Registo1 As Integer
@@ -213,7 +213,7 @@ Partial Public Class frmSAFT
                 BarraV.Value += 1
                 CustomerItem = New Customer
                 With CustomerItem
-                    .CustomerID = "" & CStr("" & reader.GetValue(reader.GetOrdinal("IdEntidade")))
+                    .CustomerID = "" & reader.GetValue(reader.GetOrdinal("IdEntidade"))
                     .CompanyName = "" & reader.GetValue(reader.GetOrdinal("NomeEntidade"))
                     .CustomerTaxID = "" & reader.GetValue(reader.GetOrdinal("NIF"))
                     .Telephone = "" & reader.GetValue(reader.GetOrdinal("TeleEntidade"))
